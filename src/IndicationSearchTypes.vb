@@ -1,0 +1,7 @@
+''' <summary>
+''' The explicit values 0 and 1 must not change if they are stored or passed on as numbers.
+''' </summary>
+Public Enum IndicationSearchTypes
+    Distance = 0        '走行距離
+    Toll = 1            '通行料金
+End Enum
