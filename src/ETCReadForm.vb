@@ -107,9 +107,9 @@ Public Class ETCReadForm
                 wbForm.Owner = Me
 
                 result = wbForm.ReadStart
-                ' The first account that does not return OK stops the loop. Later accounts are
-                ' skipped and that account's counts are not added.
-                If result <> WebForm.ReadResultTypes.OK Then Exit While
+                ' The first account that does not finish normally (None) stops the loop. Later
+                ' accounts are skipped and that account's counts are not added.
+                If result <> WebForm.ReadResultTypes.None Then Exit While
                 readNewRecord += wbForm.NewRecord
                 readOverlapRecord += wbForm.OverlapRecord
                 deleteSyncRecord += wbForm.DeleteSyncRecord

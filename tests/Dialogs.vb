@@ -1,0 +1,57 @@
+Imports System.Reflection
+
+''' <summary>
+''' Answers the modal dialogs that the forms open (message boxes and the program's own dialogs)
+''' from a WinForms timer, which ticks inside their modal loops on the test's thread.
+''' Message boxes are recorded and answered Yes/OK unless Answer says otherwise.
+''' </summary>
+Public NotInheritable Class Dialogs
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    ''' <summary>Called for each message box text; returns the button to press.</summary>
+    Public Answer As Func(Of String, DialogResult) = Function(text) DialogResult.Yes
+    ''' <summary>Called with the program's own topmost modal form.</summary>
+    Public OnDialog As Action(Of Form) = Sub(f) f.Close()
+
+    Private ReadOnly m_Timer As New Timer With {.Interval = 100}
+    Private ReadOnly m_Handling As New HashSet(Of Form)
+
+    Public Sub New()
+        AddHandler m_Timer.Tick, AddressOf Tick
+        m_Timer.Start()
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        ' A dialog being handled may open a message box; that one is answered on a later tick.
+        If top Is Nothing OrElse m_Handling.Contains(top) Then Exit Sub
+
+        If top.GetType().Name = "MessageBoxForm" Then
+            Dim text As String = CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top))
+            Messages.Add(text)
+            top.DialogResult = Answer(text)
+        Else
+            ' Run from the message loop, not inside this tick, so that the message boxes the
+            ' handler's clicks open are answered by later ticks.
+            m_Handling.Add(top)
+            top.BeginInvoke(New Action(Sub()
+                                           Try
+                                               OnDialog(top)
+                                           Finally
+                                               m_Handling.Remove(top)
+                                           End Try
+                                       End Sub))
+        End If
+    End Sub
+
+    ''' <summary>True when a recorded message contains the text.</summary>
+    Public Function Saw(text As String) As Boolean
+        Return Messages.Any(Function(m) m.Contains(text))
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Stop()
+        m_Timer.Dispose()
+    End Sub
+End Class

@@ -1,0 +1,39 @@
+Imports ETCReborn
+
+<Collection("UI")>
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartShowsLoginThatReportsEmptyCompanyCodeAndRefusesLogin()
+        Fixture.ResetAppFolder()
+        Dim loginShown As Boolean = False
+        Dim emptyCodeError As String = Nothing
+
+        Using d As New Dialogs
+            d.OnDialog = Sub(f)
+                             Dim login = TryCast(f, LoginForm)
+                             If login Is Nothing Then f.Close() : Return
+                             If Not loginShown Then
+                                 loginShown = True
+                                 login.CompanyCodeText.Text = ""
+                                 login.OKButton.PerformClick()
+                                 emptyCodeError = login.ErrProv.GetError(login.CompanyCodeText)
+                                 login.CompanyCodeText.Text = "C0001"
+                                 login.DeviceCodeText.Text = "D0001"
+                                 login.OKButton.PerformClick()
+                             Else
+                                 login.CloseButton.PerformClick()
+                             End If
+                         End Sub
+            Dim mdi As New MDIParentForm
+            mdi.Show()
+            Application.DoEvents()
+
+            Assert.True(loginShown)
+            Assert.Equal("会社コードを入力してください", emptyCodeError)
+            Assert.True(d.Saw("ログインに失敗しました"))
+            mdi.Dispose()
+        End Using
+    End Sub
+
+End Class
