@@ -50,8 +50,21 @@ Public NotInheritable Class Dialogs
         Return Messages.Any(Function(m) m.Contains(text))
     End Function
 
+    ''' <summary>Stops answering and disposes every form the test left open.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Timer.Stop()
         m_Timer.Dispose()
+        DisposeForms()
+    End Sub
+
+    ''' <summary>Disposes every open form, as the end of the program does.</summary>
+    Public Shared Sub DisposeForms()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+            Try
+                f.Dispose()
+            Catch ex As ArgumentException
+                ' Mono's MDI may try to activate a disabled sibling while a child goes away.
+            End Try
+        Next
     End Sub
 End Class
