@@ -45,6 +45,13 @@ Public NotInheritable Class Dialogs
         End If
     End Sub
 
+    ''' <summary>Types the path into an open file dialog (Mono's own form) and presses its button.</summary>
+    Public Shared Sub ChooseFile(dialog As FileDialog, path As String)
+        Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
+        CType(field("fileNameComboBox"), ComboBox).Text = path
+        CType(field("openSaveButton"), Button).PerformClick()
+    End Sub
+
     ''' <summary>True when a recorded message contains the text.</summary>
     Public Function Saw(text As String) As Boolean
         Return Messages.Any(Function(m) m.Contains(text))
