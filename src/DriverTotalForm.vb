@@ -282,7 +282,7 @@ Public Class DriverTotalForm
             Dim DirverTable As DataTable = GetDriverTable()
             DrivingDataGridViewCmCol.Items.Clear()
             DrivingDataGridViewCmCol.DataSource = DirverTable
-            DrivingDataGridViewCmCol.DataPropertyName = "乗務員名"
+            DrivingDataGridViewCmCol.DataPropertyName = DT.Columns(6).ColumnName
             DrivingDataGridViewCmCol.Name = "乗務員名"
             DrivingDataGridViewCmCol.DisplayStyleForCurrentCellOnly = True
 
@@ -294,8 +294,8 @@ Public Class DriverTotalForm
             ' "乗務員名" is what CellEndEdit checks before writing.
             .Columns.Insert(6, DrivingDataGridViewCmCol)
             .Columns.RemoveAt(7)
-            ' This replaces the DataPropertyName set above, so the combo is bound to the record's
-            ' DriverName field.
+            ' The combo is bound to the record's DriverName field; it is named so before the insert
+            ' too, since Mono binds a column only when it is added.
             .Columns(Col_Detail.DriverName).DataPropertyName = DT.Columns(6).ColumnName
             .Columns(Col_Detail.DriverName).ReadOnly = False
             .Columns(Col_Detail.DriverName).SortMode = DataGridViewColumnSortMode.Automatic

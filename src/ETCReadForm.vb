@@ -258,7 +258,7 @@ Public Class ETCReadForm
             combo.Items.Clear()
             combo.DataSource = driver
             ' The combo is bound to the driver table and shows its first column.
-            combo.DataPropertyName = "乗務員名"
+            combo.DataPropertyName = sqlTable.Columns(8).ColumnName
             combo.Name = "乗務員名"
             combo.DisplayStyleForCurrentCellOnly = True
             combo.DisplayMember = driver.Columns(0).ColumnName

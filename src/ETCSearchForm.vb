@@ -228,7 +228,7 @@ Public Partial Class ETCSearchForm
 
 
             DriverCol.DataSource = DriverTable
-            DriverCol.DataPropertyName = "乗務員名"
+            DriverCol.DataPropertyName = GridDt.Columns(8).ColumnName
             DriverCol.Name = "乗務員名"
             DriverCol.DisplayStyleForCurrentCellOnly = True
             DriverCol.DisplayMember = DriverTable.Columns(0).ColumnName
@@ -238,8 +238,8 @@ Public Partial Class ETCSearchForm
             ' pattern.
             .Columns.Insert(8, DriverCol)
             .Columns.RemoveAt(9)
-            ' This overrides the name set above, so the combo binds to the query's DriverName
-            ' column.
+            ' The combo binds to the query's DriverName column; it is named so before the insert
+            ' too, since Mono binds a column only when it is added.
             .Columns(8).DataPropertyName = GridDt.Columns(8).ColumnName
             .Columns(8).ReadOnly = False
             .Columns(8).SortMode = DataGridViewColumnSortMode.Automatic

@@ -33,7 +33,8 @@ Public Module Fixture
                              other(f)
                          End If
                      End Sub
-        Dim mdi As New ETCReborn.MDIParentForm
+        ' The default instance, as My.Application starts it and the forms refer to it.
+        Dim mdi As ETCReborn.MDIParentForm = ETCReborn.My.MyProject.Forms.MDIParentForm
         mdi.Show()
         Application.DoEvents()
         Return mdi
@@ -43,5 +44,40 @@ Public Module Fixture
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
+
+    ''' <summary>Double-clicks a grid cell: makes it current and raises the grid's DoubleClick.</summary>
+    Public Sub DoubleClickCell(grid As DataGridView, column As Integer, row As Integer)
+        grid.CurrentCell = grid(column, row)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Picks a value in a grid's combo-box cell as a user does: edit, choose, leave.</summary>
+    Public Sub ChooseInCell(grid As DataGridView, column As Integer, row As Integer, value As String)
+        grid.CurrentCell = grid(column, row)
+        grid.BeginEdit(True)
+        Dim combo = CType(grid.EditingControl, ComboBox)
+        combo.SelectedIndex = combo.FindStringExact(value)
+        grid.EndEdit()
+    End Sub
+
+    ''' <summary>The values of one grid column, top to bottom.</summary>
+    Public Function ColumnValues(grid As DataGridView, column As Integer) As String
+        Return String.Join("|", grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(column).Value.ToString()))
+    End Function
+
+    ''' <summary>Adds a driver to the master through the driver screen.</summary>
+    Public Sub AddDriver(d As Dialogs, name As String, vehicleNo As String, cardNo As String)
+        Dim other As Action(Of Form) = d.OnDialog
+        d.OnDialog = Sub(f)
+                         Dim df = CType(f, ETCReborn.DriverForm)
+                         df.DriverNameText.Text = name
+                         df.VehicleNoText.Text = vehicleNo
+                         df.CardNoText.Text = cardNo
+                         df.RegistButton.PerformClick()
+                         df.Close()
+                     End Sub
+        OpenForm(Of ETCReborn.MainForm).DriverMasterButton.PerformClick()
+        d.OnDialog = other
+    End Sub
 
 End Module

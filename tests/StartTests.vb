@@ -25,7 +25,7 @@ Public Class StartTests
                                  login.CloseButton.PerformClick()
                              End If
                          End Sub
-            Dim mdi As New MDIParentForm
+            Dim mdi As MDIParentForm = ETCReborn.My.MyProject.Forms.MDIParentForm
             mdi.Show()
             Application.DoEvents()
 
