@@ -51,6 +51,12 @@ Public Module Fixture
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Double-clicks a grid cell through the grid's CellDoubleClick.</summary>
+    Public Sub CellDoubleClick(grid As DataGridView, column As Integer, row As Integer)
+        grid.CurrentCell = grid(column, row)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {New DataGridViewCellEventArgs(column, row)})
+    End Sub
+
     ''' <summary>Picks a value in a grid's combo-box cell as a user does: edit, choose, leave.</summary>
     Public Sub ChooseInCell(grid As DataGridView, column As Integer, row As Integer, value As String)
         grid.CurrentCell = grid(column, row)

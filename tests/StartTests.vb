@@ -32,7 +32,13 @@ Public Class StartTests
             Assert.True(loginShown)
             Assert.Equal("会社コードを入力してください", emptyCodeError)
             Assert.True(d.Saw("ログインに失敗しました"))
-            mdi.Dispose()
+
+            ' The cancelled login ends in Application.Exit, whose quit message Mono leaves queued
+            ' for the next message loop: a modal loop here takes it, so later tests' dialogs run.
+            d.OnDialog = Sub(f) f.Close()
+            Using drain As New Form
+                drain.ShowDialog()
+            End Using
         End Using
     End Sub
 
