@@ -19,11 +19,12 @@ Public Module Fixture
     ''' with what a successful login sets, since the licence check refuses every company here.
     ''' Other dialogs go to the handler the test gave.
     ''' </summary>
-    Public Function StartBehindLogin(d As Dialogs, Optional cloudID As Integer = 1) As ETCReborn.MDIParentForm
+    Public Function StartBehindLogin(d As Dialogs, Optional cloud As Boolean = False) As ETCReborn.MDIParentForm
         Dim other As Action(Of Form) = d.OnDialog
         d.OnDialog = Sub(f)
                          If TypeOf f Is ETCReborn.LoginForm Then
-                             ETCReborn.Login.CloudID = cloudID
+                             If cloud Then Assert.True(ETCReborn.DB.Initialize_CloudDB())
+                             ETCReborn.Login.CloudID = 1
                              ETCReborn.Login.CompanyCode = "C0001"
                              ETCReborn.Login.CompanyName = "テスト運輸"
                              ETCReborn.Login.DeviceCode = "D0001"
@@ -38,6 +39,18 @@ Public Module Fixture
         mdi.Show()
         Application.DoEvents()
         Return mdi
+    End Function
+
+    ''' <summary>
+    ''' Starts the cloud stand-in (stubs/CloudServer) on the port of the tests' CloudDB setting,
+    ''' with a fresh copy of its seed data.
+    ''' </summary>
+    Public Function StartCloud() As CloudServer.TdsServer
+        Dim db As String = Path.Combine(Path.GetTempPath(), "etcreborn_cloud_test.db")
+        File.Delete(db)
+        Dim server As New CloudServer.TdsServer(14331, db)
+        server.Start()
+        Return server
     End Function
 
     ''' <summary>The open form of that type (an MDI child or a modeless form).</summary>
