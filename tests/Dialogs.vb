@@ -38,6 +38,9 @@ Public NotInheritable Class Dialogs
             top.BeginInvoke(New Action(Sub()
                                            Try
                                                OnDialog(top)
+                                           Catch ex As Exception
+                                               ' Recorded, so that the test's assertions show it.
+                                               Messages.Add("EXCEPTION " & ex.ToString())
                                            Finally
                                                m_Handling.Remove(top)
                                            End Try

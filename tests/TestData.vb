@@ -27,17 +27,17 @@ Public Module TestData
     End Sub
 
     ''' <summary>Rows read straight from the local database file (SQLite here).</summary>
-    Public Function Query(sql As String) As DataTable
+    Public Function Query(sql As String, Optional file As String = Nothing) As DataTable
         Dim dt As New DataTable
-        Using cn As New SqliteConnection("Data Source=" & Common.LocalDBFile.Replace("\", "/"))
+        Using cn As New SqliteConnection("Data Source=" & If(file, Common.LocalDBFile).Replace("\", "/"))
             Call New SqliteDataAdapter(sql, cn).Fill(dt)
         End Using
         Return dt
     End Function
 
     ''' <summary>One value from the local database.</summary>
-    Public Function Scalar(sql As String) As Object
-        Return Query(sql).Rows(0)(0)
+    Public Function Scalar(sql As String, Optional file As String = Nothing) As Object
+        Return Query(sql, file).Rows(0)(0)
     End Function
 
 End Module
