@@ -39,8 +39,10 @@ Public NotInheritable Class Dialogs
                                            Try
                                                OnDialog(top)
                                            Catch ex As Exception
-                                               ' Recorded, so that the test's assertions show it.
+                                               ' Recorded, so that the test's assertions show it, and
+                                               ' the dialog closed, so that the test goes on.
                                                Messages.Add("EXCEPTION " & ex.ToString())
+                                               top.Close()
                                            Finally
                                                m_Handling.Remove(top)
                                            End Try
@@ -65,6 +67,7 @@ Public NotInheritable Class Dialogs
         m_Timer.Stop()
         m_Timer.Dispose()
         DisposeForms()
+
     End Sub
 
     ''' <summary>Disposes every open form, as the end of the program does.</summary>

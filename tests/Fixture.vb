@@ -53,6 +53,46 @@ Public Module Fixture
         Return server
     End Function
 
+    ''' <summary>
+    ''' Starts the toll site stand-in (stubs/SiteServer) on the port that tests/run's http_proxy
+    ''' names, and points the LoginURL setting at it.
+    ''' </summary>
+    Public Function StartSite() As SiteServer.Site
+        Dim server As New SiteServer.Site(18081, Path.Combine(SiteServer.Site.Folder, "usage.txt"))
+        server.Start()
+        ETCReborn.Settings.Instance.LoginURL = "http://127.0.0.1:18081/etc/R?funccode=1013000000&nextfunc=1013000000"
+        Return server
+    End Function
+
+    ''' <summary>
+    ''' Makes BROWSER a script that records what xdg-open hands it, and returns a function that
+    ''' waits for and reads the record.
+    ''' </summary>
+    Public Function RecordBrowser() As Func(Of String)
+        Dim record As String = Path.Combine(Path.GetTempPath(), "etcreborn_browser.log")
+        Dim script As String = Path.Combine(Path.GetTempPath(), "etcreborn_browser.sh")
+        File.Delete(record)
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" >> " & record & vbLf)
+        Run("chmod", "+x " & script)
+        Environment.SetEnvironmentVariable("BROWSER", script)
+        Return Function()
+                   For i As Integer = 1 To 100
+                       If File.Exists(record) Then Exit For
+                       Threading.Thread.Sleep(100)
+                   Next
+                   Dim text As String = If(File.Exists(record), File.ReadAllText(record).Trim(), "")
+                   File.Delete(record)
+                   Return text
+               End Function
+    End Function
+
+    ''' <summary>Runs a command to its end, through the real Process class (the program's stand-in hides its name).</summary>
+    Public Sub Run(fileName As String, arguments As String)
+        Dim real As Type = GetType(ProcessStartInfo).Assembly.GetType("System.Diagnostics.Process")
+        Dim started As Object = real.GetMethod("Start", {GetType(ProcessStartInfo)}).Invoke(Nothing, {New ProcessStartInfo(fileName, arguments) With {.UseShellExecute = False}})
+        CallByName(started, "WaitForExit", CallType.Method)
+    End Sub
+
     ''' <summary>The open form of that type (an MDI child or a modeless form).</summary>
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Last()

@@ -27,17 +27,6 @@ Public Class StartTests
         Return marks
     End Function
 
-    ''' <summary>
-    ''' The cancelled login ends in Application.Exit, whose quit message Mono leaves queued for the
-    ''' next message loop: a modal loop here takes it, so later tests' dialogs run.
-    ''' </summary>
-    Private Shared Sub TakeQuitMessage(d As Dialogs)
-        d.OnDialog = Sub(f) f.Close()
-        Using drain As New Form
-            drain.ShowDialog()
-        End Using
-    End Sub
-
     <Fact>
     Public Sub StartShowsLoginThatReportsEachErrorAndRefusesTheLicence()
         Fixture.ResetAppFolder()
@@ -54,7 +43,6 @@ Public Class StartTests
                 Assert.True(d.Saw("お試し期間が【2020/03/31】に終了しているため、ログインできません。"))
                 ' A refused login saves no codes.
                 Assert.Equal("", ETCReborn.Settings.Instance.CompanyCode)
-                TakeQuitMessage(d)
             End Using
         Finally
             cloud.Stop()
@@ -86,7 +74,6 @@ Public Class StartTests
                 ' The saved login did not pass, so the login screen came up with the saved codes.
                 Assert.Equal("C0001/D0001", prefilled)
                 Assert.True(d.Saw("お試し期間が【2020/03/31】に終了しているため、ログインできません。"))
-                TakeQuitMessage(d)
             End Using
         Finally
             cloud.Stop()

@@ -35,6 +35,14 @@ Public Module TestData
         Return dt
     End Function
 
+    ''' <summary>Runs a statement on the local database file.</summary>
+    Public Sub Execute(sql As String)
+        Using cn As New SqliteConnection("Data Source=" & Common.LocalDBFile.Replace("\", "/")), cmd As New SqliteCommand(sql, cn)
+            cn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     ''' <summary>One value from the local database.</summary>
     Public Function Scalar(sql As String, Optional file As String = Nothing) As Object
         Return Query(sql, file).Rows(0)(0)

@@ -52,6 +52,7 @@ Public Class TdsServer
     End Function
 
     Public Sub Start()
+        m_Listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         m_Listener.Start()
         Dim accept As New Thread(Sub()
                                      Try

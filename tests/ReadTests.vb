@@ -1,0 +1,163 @@
+Imports ETCReborn
+
+<Collection("UI")>
+Public Class ReadTests
+
+    Private Const ColIndicationTime As Integer = 5, ColIndicationDistance As Integer = 6, ColVehicleNo As Integer = 7, ColDriver As Integer = 8, ColCertificate As Integer = 19
+
+    ''' <summary>The read screen, set to the period from the 1st of two months back to today.</summary>
+    Private Shared Function OpenRead() As ETCReadForm
+        OpenForm(Of MainForm).ETCReadButton.PerformClick()
+        Dim r = OpenForm(Of ETCReadForm)()
+        r.StartDatePicker.Value = New Date(Today.Year, Today.Month, 1).AddMonths(-2)
+        r.EndDatePicker.Value = Today
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub ReadStoresEveryAccountsRowsWithDriversIndicationAndCounts()
+        Fixture.ResetAppFolder()
+        Dim cloud = StartCloud(), site = StartSite()
+        Try
+            Using d As New Dialogs
+                StartBehindLogin(d, cloud:=True)
+                AddDriver(d, "山田", "12", "1111")
+                AddDriver(d, "佐藤", "5", "2222")
+                ' A row of corp01 in the period that the site no longer has.
+                AddRow(New Date(Today.Year, Today.Month, 1).AddMonths(-2), "12", 500, "****1111", "corp01")
+                Dim r = OpenRead()
+                r.ReadStartButton.PerformClick()
+
+                Assert.Equal("新規読込データ：9件 読込済データ：0件 非同期データ：1件", r.ReadRecordLabel.Text)
+                Assert.Equal(9, r.DataGrid.RowCount)
+                Assert.Equal(9L, Scalar("SELECT Count(*) FROM ETCData WHERE Fg=0"))
+                Assert.Equal("山田|山田|佐藤|山田|未登録|佐藤|未登録|山田|未登録", ColumnValues(r.DataGrid, ColDriver))
+                ' Indication from the route API: an exact route, and one found through the ICs of a place.
+                Assert.Equal("00:25|19.7", Scalar("SELECT IndicationTime || '|' || IndicationDistance FROM ETCData WHERE CertificateNo='700001'"))
+                Assert.Equal("00:33|35", Scalar("SELECT IndicationTime || '|' || IndicationDistance FROM ETCData WHERE CertificateNo='700005'"))
+                Assert.Equal("1", Scalar("SELECT Fg FROM ETCData WHERE ChargeToll=500").ToString())
+
+                r.ReadStartButton.PerformClick()
+                Assert.Equal("新規読込データ：0件 読込済データ：9件 非同期データ：0件", r.ReadRecordLabel.Text)
+                Assert.Empty(d.Messages)
+            End Using
+        Finally
+            site.Stop()
+            cloud.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordGivesItsMessageAndCancelStopsTheRead()
+        Fixture.ResetAppFolder()
+        Dim cloud = StartCloud(), site = StartSite()
+        Try
+            Using d As New Dialogs
+                StartBehindLogin(d, cloud:=True)
+                Dim cmd As New SqlClient.SqlCommand("UPDATE Nexco SET PassWord='wrong' WHERE UserID='credit01';", Common.CloudCn)
+                cmd.ExecuteNonQuery()
+                Dim r = OpenRead()
+                r.ReadStartButton.PerformClick()
+                Assert.True(d.Saw("ユーザーID【credit01】のETC利用データの読込に失敗しました。" & Environment.NewLine & "ユーザーIDまたはパスワードに誤りがあります。"))
+                Assert.Equal("", r.ReadRecordLabel.Text)
+                Assert.Equal(7L, Scalar("SELECT Count(*) FROM ETCData"))
+
+                ' Cancel while the first account is read.
+                TestData.Execute("DELETE FROM ETCData")
+                Dim cancelled As Boolean = False
+                AddHandler r.ReadStatusLabel.TextChanged, Sub()
+                                                              If Not cancelled AndAlso r.ReadStatusLabel.Text.Contains("読込中") Then
+                                                                  cancelled = True
+                                                                  r.ReadCancelButton.PerformClick()
+                                                              End If
+                                                          End Sub
+                r.ReadStartButton.PerformClick()
+                Assert.True(d.Saw("読込を中断しますが、よろしいですか？"))
+                Assert.Equal(0L, Scalar("SELECT Count(*) FROM ETCData"))
+                Assert.False(r.ReadCancelButton.Visible)
+            End Using
+        Finally
+            site.Stop()
+            cloud.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CertificateIsIssuedForTheCheckedRowsAndARowTheSiteLacksGivesItsMessage()
+        Fixture.ResetAppFolder()
+        Dim cloud = StartCloud(), site = StartSite()
+        Dim browser = RecordBrowser()
+        Try
+            Using d As New Dialogs
+                StartBehindLogin(d, cloud:=True)
+                Dim r = OpenRead()
+                r.ReadStartButton.PerformClick()
+                r.CloseButton.PerformClick()
+
+                OpenForm(Of MainForm).ETCSearchButton.PerformClick()
+                Dim s = OpenForm(Of ETCSearchForm)()
+                s.StartDatePicker.Value = New Date(Today.Year, Today.Month, 1).AddMonths(-2)
+                s.EndDatePicker.Value = Today
+                s.DateSearchButton.PerformClick()
+                ' The two corp01 trips of the 3rd, two months back.
+                Dim day = New Date(Today.Year, Today.Month, 3).AddMonths(-2).ToString("yy/MM/dd")
+                For i As Integer = 0 To s.DataGrid.RowCount - 1
+                    s.DataGrid(ColCertificate, i).Value = s.DataGrid(1, i).Value.ToString() = day
+                Next
+                s.CertificateButton.PerformClick()
+                Dim url = browser()
+                Assert.Contains("/etc/cert?", url)
+                Assert.Contains("cert=700001", url)
+                Assert.Contains("cert=700002", url)
+                Assert.Contains("利用証明書", New Net.WebClient With {.Encoding = Text.Encoding.UTF8}.DownloadString(url))
+
+                ' A stored row whose statement the site does not have.
+                AddRow(Today, "12", 500, "****1111", "corp01")
+                s.SearchResetButton.PerformClick()
+                For i As Integer = 0 To s.DataGrid.RowCount - 1
+                    s.DataGrid(ColCertificate, i).Value = CDec(s.DataGrid(13, i).Value) = 500
+                Next
+                s.CertificateButton.PerformClick()
+                Assert.True(d.Saw("ETC利用データが見つからないため、利用証明書の発行ができませんでした。"))
+            End Using
+        Finally
+            site.Stop()
+            cloud.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewsPageShowsAndTopButtonManualsAndShareFolderGoToTheDesktop()
+        Fixture.ResetAppFolder()
+        Dim site = StartSite()
+        Dim browser = RecordBrowser()
+        Try
+            Using d As New Dialogs
+                Dim mdi = StartBehindLogin(d)
+                Dim main = OpenForm(Of MainForm)()
+                Assert.Equal("お知らせ", main.InfoWeb.Document.Title)
+                Assert.Contains("ETC Reborn をご利用いただきありがとうございます。", main.InfoWeb.DocumentText)
+
+                main.NEXCOTOPButton.PerformClick()
+                Assert.Equal(Common.TOP_URL_DEFAULT, browser())
+                mdi.OperatinonManualMenu.PerformClick()
+                Assert.Equal("http://manuals.example/manual/ETCReborn_Manual.pdf", browser())
+                mdi.DataShareManualMenu.PerformClick()
+                Assert.Equal("http://manuals.example/manual/ETCReborn_DataShare.pdf", browser())
+
+                d.OnDialog = Sub(f)
+                                 Dim o = CType(f, OptionForm)
+                                 o.OptionTab.SelectedTab = o.NetworkTab
+                                 o.NetworkParentRadio.Checked = True
+                                 o.NetworkShareButton.PerformClick()
+                                 o.Close()
+                             End Sub
+                mdi.OptionMenu.PerformClick()
+                Assert.Equal(AppFolder, browser())
+            End Using
+        Finally
+            site.Stop()
+        End Try
+    End Sub
+
+End Class
