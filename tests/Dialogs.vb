@@ -67,7 +67,6 @@ Public NotInheritable Class Dialogs
         m_Timer.Stop()
         m_Timer.Dispose()
         DisposeForms()
-
     End Sub
 
     ''' <summary>Disposes every open form, as the end of the program does.</summary>
