@@ -21,10 +21,10 @@ Public Module Program
 End Module
 
 Public Class TdsServer
+    Inherits LoopbackServer
     Private Const PACKET As Integer = 4096
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
 
-    Private ReadOnly m_Listener As TcpListener
     Private ReadOnly m_Database As String
     Private ReadOnly m_Lock As New Object
 
@@ -35,7 +35,7 @@ Public Class TdsServer
     End Property
 
     Public Sub New(port As Integer, database As String)
-        m_Listener = New TcpListener(IPAddress.Loopback, port)
+        MyBase.New(port)
         m_Database = database
         If Not File.Exists(database) Then
             Using cn = Open(), cmd = cn.CreateCommand()
@@ -51,28 +51,7 @@ Public Class TdsServer
         Return cn
     End Function
 
-    Public Sub Start()
-        m_Listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
-        m_Listener.Start()
-        Dim accept As New Thread(Sub()
-                                     Try
-                                         Do
-                                             Dim client As TcpClient = m_Listener.AcceptTcpClient()
-                                             Dim worker As New Thread(Sub() Serve(client)) With {.IsBackground = True}
-                                             worker.Start()
-                                         Loop
-                                     Catch ex As SocketException
-                                         ' Stop closed the listener.
-                                     End Try
-                                 End Sub) With {.IsBackground = True}
-        accept.Start()
-    End Sub
-
-    Public Sub [Stop]()
-        m_Listener.Stop()
-    End Sub
-
-    Private Sub Serve(client As TcpClient)
+    Protected Overrides Sub Serve(client As TcpClient)
         Try
             Using stream As NetworkStream = client.GetStream(), cn As SqliteConnection = Open()
                 Do

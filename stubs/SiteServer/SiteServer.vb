@@ -22,6 +22,7 @@ Public Module Program
 End Module
 
 Public Class Site
+    Inherits LoopbackServer
 
     Private Class Account
         Public UserID, PassWord As String
@@ -43,7 +44,6 @@ Public Class Site
     End Class
 
     Private Const TITLE As String = "ＥＴＣ利用照会サービス"
-    Private ReadOnly m_Listener As TcpListener
     Private ReadOnly m_Accounts As New List(Of Account)
     Private ReadOnly m_Usage As New List(Of Usage)
     Private ReadOnly m_Routes As New List(Of String())
@@ -57,7 +57,7 @@ Public Class Site
     End Property
 
     Public Sub New(port As Integer, dataFile As String)
-        m_Listener = New TcpListener(IPAddress.Loopback, port)
+        MyBase.New(port)
         Dim thisMonth As New Date(Today.Year, Today.Month, 1)
         For Each line As String In File.ReadAllLines(dataFile)
             If line.Trim() = "" OrElse line.StartsWith("#") Then Continue For
@@ -82,30 +82,9 @@ Public Class Site
         Next
     End Sub
 
-    Public Sub Start()
-        m_Listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
-        m_Listener.Start()
-        Dim accept As New Thread(Sub()
-                                     Try
-                                         Do
-                                             Dim client As TcpClient = m_Listener.AcceptTcpClient()
-                                             Dim worker As New Thread(Sub() Serve(client)) With {.IsBackground = True}
-                                             worker.Start()
-                                         Loop
-                                     Catch ex As SocketException
-                                         ' Stop closed the listener.
-                                     End Try
-                                 End Sub) With {.IsBackground = True}
-        accept.Start()
-    End Sub
-
-    Public Sub [Stop]()
-        m_Listener.Stop()
-    End Sub
-
     '' ---- HTTP
 
-    Private Sub Serve(client As TcpClient)
+    Protected Overrides Sub Serve(client As TcpClient)
         Try
             Using stream As NetworkStream = client.GetStream()
                 ' Request line and headers, then a body of Content-Length bytes.
