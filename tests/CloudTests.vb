@@ -20,8 +20,34 @@ Public Class CloudTests
                                  f.Close()
                              End Sub
                 mdi.AccountMenu.PerformClick()
-                Assert.Equal("ログイン情報=|会社コード=C0001|会社名=テスト運輸|デバイスコード=D0001|デバイスコード登録状況=|登録可能デバイスコード数=2|デバイスコード=登録PC名|D0001=|D0002=srv", shown)
+                Assert.Equal("ログイン情報=|会社コード=C0001|会社名=テスト運輸|デバイスコード=D0001|デバイスコード登録状況=|登録可能デバイスコード数=3|デバイスコード=登録PC名|D0001=|D0002=srv|D0003=", shown)
             End Using
+        Finally
+            cloud.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>The device code rules behind the login (the licence check refuses before them on the screen).</summary>
+    <Fact>
+    Public Sub DeviceCodeIsCheckedAgainstThisPCAndRegisteredOnce()
+        Fixture.ResetAppFolder()
+        Dim cloud = StartCloud()
+        Try
+            Assert.True(DB.Initialize_CloudDB())
+            ' The company check sets CloudID even for the ended trial that refuses the login.
+            Login.CompanyCode = "C0001"
+            Assert.Equal(Login.LoginErrTypes.Trial_End, Login.CheckLogin_CompanyCode())
+            Dim check = Function(code As String)
+                            Login.DeviceCode = code
+                            Return Login.CheckLogin_DeviceCode()
+                        End Function
+            Assert.Equal(Login.LoginErrTypes.DeviceCode_None, check("D9999"))
+            Assert.Equal(Login.LoginErrTypes.DeviceCode_Already, check("D0002"))
+            Assert.Equal(Login.LoginErrTypes.DeviceCode_NewUser, check("D0001"))
+            Login.SetDeviceRegist()
+            Assert.Equal(Login.LoginErrTypes.Success, check("D0001"))
+            Assert.Equal(Login.LoginErrTypes.DeviceCode_OtherUse, check("D0003"))
+            Assert.Equal("D0001", Login.DeviceCode_OtherUse)
         Finally
             cloud.Stop()
         End Try

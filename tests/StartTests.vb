@@ -33,13 +33,14 @@ Public Class StartTests
         Dim cloud = StartCloud()
         Try
             Using d As New Dialogs
-                Dim marks = AnswerLogin(d, {({"", "D0001"}), ({"C0001", ""}), ({"X9999", "D0001"}), ({"C0001", "D0001"})})
+                Dim marks = AnswerLogin(d, {({"", "D0001"}), ({"C0001", ""}), ({"X9999", "D0001"}), ({"C0002", "D0001"}), ({"C0001", "D0001"})})
                 Dim mdi As MDIParentForm = ETCReborn.My.MyProject.Forms.MDIParentForm
                 mdi.Show()
                 Application.DoEvents()
 
-                Assert.Equal({"会社コードを入力してください", "デバイスコードを入力してください", "", ""}, marks)
+                Assert.Equal({"会社コードを入力してください", "デバイスコードを入力してください", "", "", ""}, marks)
                 Assert.True(d.Saw("会社コードに誤りがあります"))
+                Assert.True(d.Saw("入力した会社コードは現在使用できません。"))
                 Assert.True(d.Saw("お試し期間が【2020/03/31】に終了しているため、ログインできません。"))
                 ' A refused login saves no codes.
                 Assert.Equal("", ETCReborn.Settings.Instance.CompanyCode)
