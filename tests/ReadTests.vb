@@ -3,7 +3,7 @@ Imports ETCReborn
 <Collection("UI")>
 Public Class ReadTests
 
-    Private Const ColIndicationTime As Integer = 5, ColIndicationDistance As Integer = 6, ColVehicleNo As Integer = 7, ColDriver As Integer = 8, ColCertificate As Integer = 19
+    Private Const ColIndicationTime As Integer = 5, ColIndicationDistance As Integer = 6, ColDriver As Integer = 8, ColCertificate As Integer = 19
 
     ''' <summary>The read screen, set to the period from the 1st of two months back to today.</summary>
     Private Shared Function OpenRead() As ETCReadForm
@@ -39,6 +39,13 @@ Public Class ReadTests
 
                 r.ReadStartButton.PerformClick()
                 Assert.Equal("新規読込データ：0件 読込済データ：9件 非同期データ：0件", r.ReadRecordLabel.Text)
+
+                ' With indication off in the options, the route API is not asked and its columns are hidden.
+                ETCReborn.Settings.Instance.IndicationViewType = IndicationViewTypes.View_Disable
+                r.ReadStartButton.PerformClick()
+                Assert.Equal("|", Scalar("SELECT IndicationTime || '|' || IndicationDistance FROM ETCData WHERE CertificateNo='700001'"))
+                Assert.False(r.DataGrid.Columns(ColIndicationTime).Visible)
+                Assert.False(r.DataGrid.Columns(ColIndicationDistance).Visible)
                 Assert.Empty(d.Messages)
             End Using
         Finally
