@@ -30,7 +30,7 @@ Public Class ReportWriter
     End Sub
 
     Public Sub Open(layoutFile As String)
-        Window.Layout = IO.Path.GetFileName(layoutFile.Replace("\", "/"))
+        Window.LayoutFile = IO.Path.GetFileName(layoutFile.Replace("\", "/"))
         Window.ShowItems()
     End Sub
 
@@ -58,7 +58,7 @@ End Class
 Public Class ReportWindow
     Inherits Form
 
-    Public Layout As String = ""
+    Public LayoutFile As String = ""
     Public ReadOnly Items As New Dictionary(Of String, String)
     Public ReadOnly Grid As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False}
     Private ReadOnly m_Text As New TextBox With {.Dock = DockStyle.Top, .Multiline = True, .ReadOnly = True, .Height = 120}
@@ -70,6 +70,6 @@ Public Class ReportWindow
     End Sub
 
     Public Sub ShowItems()
-        m_Text.Text = Layout & Environment.NewLine & String.Join(Environment.NewLine, Items.Select(Function(i) i.Key & ": " & i.Value))
+        m_Text.Text = LayoutFile & Environment.NewLine & String.Join(Environment.NewLine, Items.Select(Function(i) i.Key & ": " & i.Value))
     End Sub
 End Class

@@ -15,7 +15,7 @@ Public Class ReportTests
     Private Shared Function Printed() As String
         Dim w = OpenForm(Of ReportWindow)()
         Dim rows = CType(w.Grid.DataSource, DataTable)
-        Dim text = String.Join("|", w.Text, w.Layout, String.Join(",", w.Items.Select(Function(i) i.Key.Replace("レポート1.セクション1.", "") & "=" & i.Value)), rows.Rows.Count)
+        Dim text = String.Join("|", w.Text, w.LayoutFile, String.Join(",", w.Items.Select(Function(i) i.Key.Replace("レポート1.セクション1.", "") & "=" & i.Value)), rows.Rows.Count)
         w.Dispose()
         Return text
     End Function

@@ -293,7 +293,8 @@ Public Class TdsServer
         Dim types(dr.FieldCount - 1) As Byte
         out.WriteByte(&H81) : WriteU16(out, dr.FieldCount)
         For i As Integer = 0 To dr.FieldCount - 1
-            Dim sample As Object = rows.Select(Function(r) r(i)).FirstOrDefault(Function(v) Not IsDBNull(v))
+            Dim column As Integer = i
+            Dim sample As Object = rows.Select(Function(r) r(column)).FirstOrDefault(Function(v) Not IsDBNull(v))
             types(i) = TypeOf_(sample)
             out.Write(New Byte() {0, 0, 0, 0, 1, 0}, 0, 6) ' user type, flags (nullable)
             out.WriteByte(types(i))
