@@ -13,6 +13,7 @@ Public Class NetworkTests
         If Directory.Exists(parent) Then Directory.Delete(parent, True)
         Directory.CreateDirectory(parent)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InstallFile", "ETCDB.mdb"), Path.Combine(parent, "ETCDB.mdb"))
+        Run("mkdir", "-p /srv")
         Run("ln", "-sfn " & parent & " /srv/ETCReborn")
         Return Path.Combine(parent, "ETCDB.mdb")
     End Function
