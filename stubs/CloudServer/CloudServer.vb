@@ -28,12 +28,6 @@ Public Class TdsServer
     Private ReadOnly m_Database As String
     Private ReadOnly m_Lock As New Object
 
-    Public Shared ReadOnly Property Folder As String
-        Get
-            Return Path.GetDirectoryName(GetType(TdsServer).Assembly.Location)
-        End Get
-    End Property
-
     Public Sub New(port As Integer, database As String)
         MyBase.New(port)
         m_Database = database

@@ -8,6 +8,13 @@ Public MustInherit Class LoopbackServer
 
     Private ReadOnly m_Listener As TcpListener
 
+    ''' <summary>The server program's folder, where its data files are.</summary>
+    Public Shared ReadOnly Property Folder As String
+        Get
+            Return IO.Path.GetDirectoryName(GetType(LoopbackServer).Assembly.Location)
+        End Get
+    End Property
+
     Protected Sub New(port As Integer)
         m_Listener = New TcpListener(IPAddress.Loopback, port)
     End Sub

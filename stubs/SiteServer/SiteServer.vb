@@ -50,12 +50,6 @@ Public Class Site
     Private ReadOnly m_Areas As New Dictionary(Of String, String())
     Private ReadOnly m_Sessions As New Dictionary(Of String, Session)
 
-    Public Shared ReadOnly Property Folder As String
-        Get
-            Return Path.GetDirectoryName(GetType(Site).Assembly.Location)
-        End Get
-    End Property
-
     Public Sub New(port As Integer, dataFile As String)
         MyBase.New(port)
         Dim thisMonth As New Date(Today.Year, Today.Month, 1)
