@@ -15,7 +15,8 @@ Public Class MenuTests
                          End Sub
             mdi.VersionMenu.PerformClick()
         End Using
-        Assert.Contains(GetType(VersionForm).Assembly.GetName().Version.ToString(), shown)
+        ' My.Application.Info reads the entry assembly: ETCReborn.exe when the program runs, the runner here.
+        Assert.Equal("ETC Reborn  Ver." & Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString(), shown)
     End Sub
 
     <Fact>
