@@ -462,9 +462,11 @@ Public Class ETCReadForm
             ' ? marks, and their names are ignored.
             sql = "UPDATE ETCData SET ETCData.DemandType = ?  WHERE (((ETCData.[No])= ?));"
             typeValue = CInt(demandType)
-        Else
+        ElseIf currentCol = Col.Payment Then
             sql = "UPDATE ETCData SET ETCData.PaymentType = ?  WHERE (((ETCData.[No])= ?));"
             typeValue = CInt(paymentType)
+        Else
+            Exit Sub
         End If
         Try
             Dim sqlCommand = New OleDb.OleDbCommand(sql, LocalCn)

@@ -547,9 +547,11 @@ Public Partial Class ETCSearchForm
             sql = "UPDATE ETCData SET ETCData.DemandType = " & CStr(d) & "  WHERE (((ETCData.[No])= " & CStr(no) & "));"
 
 
-        Else
+        ElseIf column = Col.Payment Then
             sql = "UPDATE ETCData SET ETCData.PaymentType = " & CStr(p) & "  WHERE (((ETCData.[No])= " & CStr(no) & "));"
 
+        Else
+            Exit Sub
         End If
 
         Try

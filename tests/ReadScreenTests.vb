@@ -29,6 +29,7 @@ Public Class ReadScreenTests
 
             DoubleClickCell(r.DataGrid, ColDemandOther, 0)
             DoubleClickCell(r.DataGrid, ColPayment, 1)
+            DoubleClickCell(r.DataGrid, 1, 1) ' A double-click outside the mark columns writes nothing.
             Dim first = CLng(r.DataGrid(0, 0).Value), second = CLng(r.DataGrid(0, 1).Value)
             Assert.Equal(3L, Scalar("SELECT DemandType FROM ETCData WHERE [No]=" & first))
             Assert.Equal(1L, Scalar("SELECT PaymentType FROM ETCData WHERE [No]=" & second))

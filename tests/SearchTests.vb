@@ -54,6 +54,7 @@ Public Class SearchTests
             s.SearchResetButton.PerformClick()
             DoubleClickCell(s.DataGrid, ColDemand, 0)
             DoubleClickCell(s.DataGrid, ColPayment, 1)
+            DoubleClickCell(s.DataGrid, 1, 1) ' A double-click outside the mark columns writes nothing.
             Dim newest = CLng(s.DataGrid(0, 0).Value), middle = CLng(s.DataGrid(0, 1).Value)
             Assert.Equal(1L, Scalar("SELECT DemandType FROM ETCData WHERE [No]=" & newest))
             Assert.Equal(1L, Scalar("SELECT PaymentType FROM ETCData WHERE [No]=" & middle))
