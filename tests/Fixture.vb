@@ -57,8 +57,10 @@ Public Module Fixture
     ''' Starts the toll site stand-in (stubs/SiteServer) on the port that tests/run's http_proxy
     ''' names, and points the LoginURL setting at it.
     ''' </summary>
-    Public Function StartSite() As SiteServer.Site
-        Dim server As New SiteServer.Site(18081, Path.Combine(SiteServer.Site.Folder, "usage.txt"))
+    Public Function StartSite(Optional moreRows As IEnumerable(Of String) = Nothing) As SiteServer.Site
+        Dim data As String = Path.Combine(Path.GetTempPath(), "etcreborn_usage.txt")
+        File.WriteAllLines(data, File.ReadAllLines(Path.Combine(SiteServer.Site.Folder, "usage.txt")).Concat(If(moreRows, {})))
+        Dim server As New SiteServer.Site(18081, data)
         server.Start()
         ETCReborn.Settings.Instance.LoginURL = "http://127.0.0.1:18081/etc/R?funccode=1013000000&nextfunc=1013000000"
         Return server

@@ -17,7 +17,8 @@ Public Class ReadTests
     <Fact>
     Public Sub ReadStoresEveryAccountsRowsWithDriversIndicationAndCounts()
         Fixture.ResetAppFolder()
-        Dim cloud = StartCloud(), site = StartSite()
+        ' Twenty trips of three months back, for a read of more rows than the grid shows at once.
+        Dim cloud = StartCloud(), site = StartSite(Enumerable.Range(1, 20).Select(Function(i) String.Join(vbTab, "corp01", 710000 + i, "M-3/" & i, "08:00", "08:25", "東京", "横浜町田", 1250, 250, 1000, 0, 1, 12, "****1111", "")))
         Try
             Using d As New Dialogs
                 StartBehindLogin(d, cloud:=True)
@@ -37,12 +38,15 @@ Public Class ReadTests
                 Assert.Equal("00:33|35", Scalar("SELECT IndicationTime || '|' || IndicationDistance FROM ETCData WHERE CertificateNo='700005'"))
                 Assert.Equal("1", Scalar("SELECT Fg FROM ETCData WHERE ChargeToll=500").ToString())
 
+                r.StartDatePicker.Value = r.StartDatePicker.Value.AddMonths(-1)
                 r.ReadStartButton.PerformClick()
-                Assert.Equal("新規読込データ：0件 読込済データ：9件 非同期データ：0件", r.ReadRecordLabel.Text)
+                Assert.Equal("新規読込データ：20件 読込済データ：9件 非同期データ：0件", r.ReadRecordLabel.Text)
+                Assert.True(r.DataGrid.DisplayedRowCount(False) < 29)
 
                 ' With indication off in the options, the route API is not asked and its columns are hidden.
                 ETCReborn.Settings.Instance.IndicationViewType = IndicationViewTypes.View_Disable
                 r.ReadStartButton.PerformClick()
+                Assert.Equal("新規読込データ：0件 読込済データ：29件 非同期データ：0件", r.ReadRecordLabel.Text)
                 Assert.Equal("|", Scalar("SELECT IndicationTime || '|' || IndicationDistance FROM ETCData WHERE CertificateNo='700001'"))
                 Assert.False(r.DataGrid.Columns(ColIndicationTime).Visible)
                 Assert.False(r.DataGrid.Columns(ColIndicationDistance).Visible)
