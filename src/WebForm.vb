@@ -307,22 +307,7 @@ Public Class WebForm
             Return ReadResultTypes.ReadStop
         End If
 
-        ' If the page does not contain this text, the account is treated as a credit card and the
-        ' search-condition link is followed. Otherwise it is treated as corporate. The card type
-        ' decides the form indexes and the cell layout used later.
-        If SearchSorce(">利用明細検索<") = False Then
-            m_CardType = CardTypes.Credit
-            For i As Integer = 0 To wb.Document.GetElementsByTagName("a").Count - 1
-                If wb.Document.GetElementsByTagName("a")(i).OuterText = "検索条件の指定" Then
-                    wb.Document.GetElementsByTagName("a")(i).InvokeMember("click")
-                    ViewWait()
-                    Exit For
-                End If
-            Next
-
-        Else
-            m_CardType = CardTypes.Corprate
-        End If
+        SelectCardType()
 
         m_ReadProgress += 1
         m_ReadStatus = " 【" & m_userID & "】ETC利用データ読込中"
@@ -360,6 +345,25 @@ Public Class WebForm
 
         Return ret
     End Function
+
+    Private Sub SelectCardType()
+        ' If the page does not contain this text, the account is treated as a credit card and the
+        ' search-condition link is followed. Otherwise it is treated as corporate. The card type
+        ' decides the form indexes and the cell layout used later.
+        If SearchSorce(">利用明細検索<") = False Then
+            m_CardType = CardTypes.Credit
+            For i As Integer = 0 To wb.Document.GetElementsByTagName("a").Count - 1
+                If wb.Document.GetElementsByTagName("a")(i).OuterText = "検索条件の指定" Then
+                    wb.Document.GetElementsByTagName("a")(i).InvokeMember("click")
+                    ViewWait()
+                    Exit For
+                End If
+            Next
+
+        Else
+            m_CardType = CardTypes.Corprate
+        End If
+    End Sub
 
     Private Function ReadAcquistition() As ReadResultTypes
         Dim IsLastPage As Boolean = False
@@ -955,9 +959,8 @@ Public Class WebForm
         m_ReadProgress += 1
 
         m_ReadStatus = "条件設定"
-        If (SearchSorce(">利用明細検索<") = True) Then
-            SearchCondition(CardTypes.Corprate)
-        End If
+        SelectCardType()
+        SearchCondition(m_CardType)
 
         m_ReadProgress += 1
 

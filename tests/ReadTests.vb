@@ -110,17 +110,20 @@ Public Class ReadTests
                 s.StartDatePicker.Value = New Date(Today.Year, Today.Month, 1).AddMonths(-2)
                 s.EndDatePicker.Value = Today
                 s.DateSearchButton.PerformClick()
-                ' The two corp01 trips of the 3rd, two months back.
-                Dim day = New Date(Today.Year, Today.Month, 3).AddMonths(-2).ToString("yy/MM/dd")
-                For i As Integer = 0 To s.DataGrid.RowCount - 1
-                    s.DataGrid(ColCertificate, i).Value = s.DataGrid(1, i).Value.ToString() = day
-                Next
-                s.CertificateButton.PerformClick()
-                Dim url = browser()
-                Assert.Contains("/etc/cert?", url)
-                Assert.Contains("cert=700001", url)
-                Assert.Contains("cert=700002", url)
-                Assert.Contains("利用証明書", New Net.WebClient With {.Encoding = Text.Encoding.UTF8}.DownloadString(url))
+                ' Ticks the rows of these statement numbers, asks for their certificate and returns its page.
+                Dim issue = Function(numbers As String()) As String
+                                For i As Integer = 0 To s.DataGrid.RowCount - 1
+                                    s.DataGrid(ColCertificate, i).Value = numbers.Contains(Scalar("SELECT CertificateNo FROM ETCData WHERE [No]=" & CStr(s.DataGrid(0, i).Value)).ToString())
+                                Next
+                                s.CertificateButton.PerformClick()
+                                Return New Net.WebClient With {.Encoding = Text.Encoding.UTF8}.DownloadString(browser())
+                            End Function
+                ' Two corp01 trips in different months, then a trip of the credit card.
+                Dim page = issue({"700001", "700007"})
+                Assert.Contains("<h1>利用証明書</h1>", page)
+                Assert.Contains("700001", page)
+                Assert.Contains("700007", page)
+                Assert.Contains("800001", issue({"800001"}))
 
                 ' A stored row whose statement the site does not have.
                 AddRow(Today, "12", 500, "****1111", "corp01")

@@ -214,7 +214,8 @@ Public Class Site
                 s.Months = New List(Of Date) From {s.From}
                 s.Month = 0 : s.Page = 0
         End Select
-        Return ResultPage(s)
+        ' Ticks sent with a page move stay ticked on the next page, as hidden fields of its form.
+        Return ResultPage(s, If(form("funccode") = "nav", form.GetValues("cert"), Nothing))
     End Function
 
     Private Shared Function DayOf(y As String, m As String, d As String) As Date
@@ -269,11 +270,14 @@ Public Class Site
         Return "<td><span>" & String.Join("<BR>", parts.Select(Function(p) If(p = "", "&nbsp;", E(p)))) & "</span></td>"
     End Function
 
-    Private Function ResultPage(s As Session) As String
+    Private Function ResultPage(s As Session, ticked As String()) As String
         Dim month As Date = s.Months(s.Month)
         Dim all As List(Of Usage) = Rows(s)
         Dim pages As Integer = Math.Max(1, CInt(Math.Ceiling(all.Count / s.PageSize)))
         Dim b As New StringBuilder("<form method=""post"" action=""/etc/R""><input type=""hidden"" name=""funccode"" value=""nav"">")
+        For Each number As String In If(ticked, {})
+            b.Append("<input type=""hidden"" name=""cert"" value=""" & E(number) & """>")
+        Next
         b.Append(Button("prevMonth", "前月<<", s.Month > 0) & Button("firstMonth", "最初の月", True))
         b.Append(Button("lastMonth", "最後の月", True) & Button("nextMonth", ">>翌月", s.Month < s.Months.Count - 1))
         b.Append("<h3>" & month.ToString("yyyy年M月") & "</h3>")
