@@ -18,7 +18,6 @@ Partial Class VersionForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.VersionLabel = New System.Windows.Forms.Label()
-        Me.CopyrightLabel = New System.Windows.Forms.Label()
         Me.OKButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -29,19 +28,12 @@ Partial Class VersionForm
         Me.VersionLabel.Name = "VersionLabel"
         Me.VersionLabel.TabIndex = 0
         '
-        'CopyrightLabel
-        '
-        Me.CopyrightLabel.AutoSize = True
-        Me.CopyrightLabel.Location = New System.Drawing.Point(24, 52)
-        Me.CopyrightLabel.Name = "CopyrightLabel"
-        Me.CopyrightLabel.TabIndex = 1
-        '
         'OKButton
         '
         Me.OKButton.Location = New System.Drawing.Point(206, 88)
         Me.OKButton.Name = "OKButton"
         Me.OKButton.Size = New System.Drawing.Size(75, 25)
-        Me.OKButton.TabIndex = 2
+        Me.OKButton.TabIndex = 1
         Me.OKButton.Text = "OK"
         Me.OKButton.UseVisualStyleBackColor = True
         '
@@ -52,7 +44,6 @@ Partial Class VersionForm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(300, 128)
         Me.Controls.Add(Me.VersionLabel)
-        Me.Controls.Add(Me.CopyrightLabel)
         Me.Controls.Add(Me.OKButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -65,6 +56,5 @@ Partial Class VersionForm
     End Sub
 
     Friend WithEvents VersionLabel As Label
-    Friend WithEvents CopyrightLabel As Label
     Friend WithEvents OKButton As Button
 End Class

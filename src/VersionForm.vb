@@ -8,7 +8,6 @@ Public Class VersionForm
         With My.Application.Info.Version
             VersionLabel.Text = APPNAME & "  Ver." & .Major & "." & .Minor & "." & .Build & "." & .Revision
         End With
-        CopyrightLabel.Text = My.Application.Info.Copyright
     End Sub
 
     Private Sub OKButton_Click(sender As Object, e As EventArgs) Handles OKButton.Click

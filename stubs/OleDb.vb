@@ -92,9 +92,6 @@ Namespace Global.System.Data.OleDb
         Public Property Connection As OleDbConnection
         Public ReadOnly Property Parameters As New OleDbParameterCollection
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(cmdText As String, connection As OleDbConnection)
             CommandText = cmdText
             Me.Connection = connection
@@ -123,12 +120,6 @@ Namespace Global.System.Data.OleDb
             Return New OleDbDataReader(ToSqlite().ExecuteReader())
         End Function
 
-        Public Function ExecuteScalar() As Object
-            Using cmd As SqliteCommand = ToSqlite()
-                Return cmd.ExecuteScalar()
-            End Using
-        End Function
-
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -154,18 +145,8 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ordinal As Integer) As Object
-            Get
-                Return m_Reader(ordinal)
-            End Get
-        End Property
-
         Public Function Read() As Boolean
             Return m_Reader.Read()
-        End Function
-
-        Public Function GetString(ordinal As Integer) As String
-            Return m_Reader.GetValue(ordinal).ToString()
         End Function
 
         Public Sub Close()

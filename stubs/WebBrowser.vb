@@ -226,8 +226,6 @@ Namespace Global.System.Windows.Forms
                     Next
                 Case "checked"
                     SetChecked(String.Equals(value, "true", StringComparison.OrdinalIgnoreCase) OrElse value = "checked")
-                Case "className"
-                    m_Node.SetAttributeValue("class", value)
                 Case Else
                     m_Node.SetAttributeValue(attributeName, value)
             End Select

@@ -91,28 +91,4 @@ Public Class CloudTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub OptionParentPCListComesFromCloudDevicesWithoutThisPC()
-        Fixture.ResetAppFolder()
-        Dim cloud = StartCloud()
-        Try
-            Using d As New Dialogs
-                Dim mdi = StartBehindLogin(d, cloud:=True)
-                ' This PC's first login registered it as D0001.
-                Login.SetDeviceRegist()
-                Dim items As String = Nothing
-                d.OnDialog = Sub(f)
-                                 Dim o = CType(f, OptionForm)
-                                 GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o.NetworkParentPCCombo, New Object() {EventArgs.Empty})
-                                 items = String.Join("|", o.NetworkParentPCCombo.Items.Cast(Of Object))
-                                 o.Close()
-                             End Sub
-                mdi.OptionMenu.PerformClick()
-                Assert.Equal("srv", items)
-            End Using
-        Finally
-            cloud.Stop()
-        End Try
-    End Sub
-
 End Class

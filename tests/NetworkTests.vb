@@ -34,12 +34,15 @@ Public Class NetworkTests
         Try
             Using d As New Dialogs
                 Dim mdi = StartBehindLogin(d, cloud:=True)
+                ' This PC's first login registered it as D0001; the list holds the company's other PCs.
                 Login.SetDeviceRegist()
+                Dim items As String = Nothing
                 d.OnDialog = Sub(f)
                                  Dim o = CType(f, OptionForm)
                                  o.OptionTab.SelectedTab = o.NetworkTab
                                  o.NetworkChildRadio.Checked = True
                                  GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o.NetworkParentPCCombo, New Object() {EventArgs.Empty})
+                                 items = String.Join("|", o.NetworkParentPCCombo.Items.Cast(Of Object))
                                  o.NetworkParentPCCombo.SelectedIndex = 0
                                  o.NetworkParentDBCheckButton.PerformClick()
                                  o.NetworkParentPCCombo.Text = "nopc"
@@ -47,6 +50,7 @@ Public Class NetworkTests
                                  o.Close()
                              End Sub
                 mdi.OptionMenu.PerformClick()
+                Assert.Equal("srv", items)
                 Assert.Equal(2, d.Messages.Count)
                 Assert.Equal("接続に成功しました。", d.Messages(0))
                 Assert.Contains("親PCのデータベースフォルダが見つかりません", d.Messages(1))

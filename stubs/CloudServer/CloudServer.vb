@@ -195,26 +195,15 @@ Public Class TdsServer
                 End If
                 If type = &HE7 OrElse type = &HEF Then Return Encoding.Unicode.GetString(bytes.ToArray())
                 Return Encoding.UTF8.GetString(bytes.ToArray())
-            Case &H26, &H68, &H6D, &H6F ' intn, bitn, fltn, datetimen
+            Case &H26, &H6F ' intn, datetimen
                 pos += 1
                 Dim length As Integer = msg(pos) : pos += 1
                 If length = 0 Then Return DBNull.Value
                 Dim value As Object = FixedValue(type, length, msg, pos)
                 pos += length
                 Return value
-            Case &H6A, &H6C ' decimal, numeric
-                Dim scale As Integer = msg(pos + 2) : pos += 3
-                Dim length As Integer = msg(pos) : pos += 1
-                If length = 0 Then Return DBNull.Value
-                Dim magnitude As Decimal = 0
-                For i As Integer = length - 1 To 1 Step -1
-                    magnitude = magnitude * 256 + msg(pos + i)
-                Next
-                Dim value As Decimal = magnitude / CDec(Math.Pow(10, scale)) * If(msg(pos) = 1, 1, -1)
-                pos += length
-                Return value
-            Case Else ' fixed-length types: int1, bit, int2, int4, int8, float, datetime
-                Dim length As Integer = New Dictionary(Of Byte, Integer) From {{&H30, 1}, {&H32, 1}, {&H34, 2}, {&H38, 4}, {&H7F, 8}, {&H3E, 8}, {&H3D, 8}}(type)
+            Case Else ' fixed-length types: int1, int2, int4, int8, datetime
+                Dim length As Integer = New Dictionary(Of Byte, Integer) From {{&H30, 1}, {&H34, 2}, {&H38, 4}, {&H7F, 8}, {&H3D, 8}}(type)
                 Dim value As Object = FixedValue(type, length, msg, pos)
                 pos += length
                 Return value
@@ -223,8 +212,6 @@ Public Class TdsServer
 
     Private Shared Function FixedValue(type As Byte, length As Integer, msg As Byte(), pos As Integer) As Object
         Select Case type
-            Case &H68, &H32 : Return msg(pos) <> 0
-            Case &H6D, &H3E : Return If(length = 4, CDbl(BitConverter.ToSingle(msg, pos)), BitConverter.ToDouble(msg, pos))
             Case &H6F, &H3D
                 If length = 4 Then Return New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(msg, pos)).AddMinutes(BitConverter.ToUInt16(msg, pos + 2))
                 Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(msg, pos)).AddMilliseconds(BitConverter.ToUInt32(msg, pos + 4) * 10 / 3.0)

@@ -183,7 +183,6 @@ Public Class Site
             Case "cond"
                 Return ConditionPage(s)
             Case "search"
-                Dim base As Integer = If(s.Account.Corporate, 2016, 2015)
                 s.From = DayOf(form("fromYYYY"), form("fromMM"), form("fromDD"))
                 s.To = DayOf(form("toYYYY"), form("toMM"), form("toDD"))
                 If Not s.Account.Corporate AndAlso form("hyojiCnt") IsNot Nothing Then s.PageSize = CInt(form("hyojiCnt"))
