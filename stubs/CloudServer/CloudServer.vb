@@ -8,15 +8,12 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
 Imports System.Text.RegularExpressions
-Imports System.Threading
 Imports Mono.Data.Sqlite
 
 Public Module Program
     Public Sub Main(args() As String)
         Dim server As New TdsServer(CInt(args(0)), If(args.Length > 1, args(1), Path.Combine(TdsServer.Folder, "cloud.db")))
-        server.Start()
-        Console.WriteLine("cloud stand-in on 127.0.0.1:" & args(0))
-        Thread.Sleep(Timeout.Infinite)
+        server.RunUntilKilled("cloud stand-in")
     End Sub
 End Module
 

@@ -39,6 +39,13 @@ Public MustInherit Class LoopbackServer
         accept.Start()
     End Sub
 
+    ''' <summary>Starts, says where it listens and keeps the server program running until it is killed.</summary>
+    Public Sub RunUntilKilled(description As String)
+        Start()
+        Console.WriteLine(description & " on " & m_Listener.LocalEndpoint.ToString())
+        Thread.Sleep(Timeout.Infinite)
+    End Sub
+
     Public Sub [Stop]()
         m_Listener.Stop()
     End Sub

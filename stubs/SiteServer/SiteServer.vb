@@ -9,15 +9,12 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
-Imports System.Threading
 Imports System.Web
 
 Public Module Program
     Public Sub Main(args() As String)
         Dim server As New Site(CInt(args(0)), If(args.Length > 1, args(1), Path.Combine(Site.Folder, "usage.txt")))
-        server.Start()
-        Console.WriteLine("toll site stand-in on 127.0.0.1:" & args(0))
-        Thread.Sleep(Timeout.Infinite)
+        server.RunUntilKilled("toll site stand-in")
     End Sub
 End Module
 
