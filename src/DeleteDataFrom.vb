@@ -55,9 +55,9 @@ Public Class DeleteDataFrom
             End If
 
         Catch ex As Exception
-            ' A failed count becomes zero, so the user sees the no-data message and nothing is
-            ' deleted.
-            I_COUNT = 0
+            ' A failed count shows its error, and nothing is deleted.
+            MessageBox.Show(ex.Message, "ETC Reborn")
+            Exit Sub
         Finally
             If dr IsNot Nothing Then
                 dr.Close()

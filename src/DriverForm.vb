@@ -82,7 +82,7 @@ Public Class DriverForm
         If InputBlankCheck(DriverNameText, ErrProv) = False Then
             Exit Sub
 
-        ElseIf CardNoText.Text.IndexOf("-") > 0 Then
+        ElseIf CardNoText.Text.IndexOf("-") >= 0 Then
 
             ErrProv.SetError(CardNoText, "ハイフンは不要です")
             Exit Sub
@@ -174,12 +174,12 @@ Public Class DriverForm
         End If
 
         If MessageBox.Show("乗務員：【" & DataGrid.Item(Col_Driver.Driver, DataGrid.CurrentCell.RowIndex).Value.ToString & "】" & Environment.NewLine & "削除してもよろしいですか？", "ETC Reborn", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-            EditNo = CInt(DataGrid.Item(Col_Driver.No, DataGrid.CurrentCell.RowIndex).Value)
+            Dim DeleteNo As Integer = CInt(DataGrid.Item(Col_Driver.No, DataGrid.CurrentCell.RowIndex).Value)
 
             ' Deletion only sets Fg to 1, which hides the row from the grid.
             Dim sql As String = "UPDATE Driver " _
              & "SET Driver.Fg = 1 " _
-             & " WHERE (((Driver.[No])= " & EditNo & "));"
+             & " WHERE (((Driver.[No])= " & DeleteNo & "));"
 
             Try
                 Dim Cmd As New OleDb.OleDbCommand(sql, LocalCn)

@@ -88,6 +88,7 @@ Public Class DriverTotalForm
     Private m_search_VehicloNo As String
     Private m_search_Driver As String
     Private m_search_Date As String
+    Private m_search_DateText As String
     Private m_ViewType As ViewTypes = ViewTypes.Total_ALL
     Private m_SelectDetail As String
     Private m_sort_Detail As String
@@ -146,6 +147,7 @@ Public Class DriverTotalForm
         StartDatePicker.Value = New Date(Date.Today.Year, Date.Today.Month, 1)
         EndDatePicker.Value = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(1).AddDays(-1)
         m_search_Date = "((ETCData.LandingDate)>= '" & StartDatePicker.Value.ToString("yy/MM/dd") & "') AND ((ETCData.LandingDate)<= '" & EndDatePicker.Value.ToString("yy/MM/dd") & "' )"
+        m_search_DateText = "(" & StartDatePicker.Value.ToLongDateString() & "～" & EndDatePicker.Value.ToLongDateString() & ")"
 
         Common.EnableDoubleBuffering(DataGrid)
 
@@ -192,8 +194,8 @@ Public Class DriverTotalForm
         ' The name filter is also kept in the search fields, so SumView and the detail printout
         ' cover only this driver or vehicle. DateSearchButton_Click clears them.
         If m_FormType = FormTypes.VehileNo Then
-            Sql &= " AND((ETCData.VehicleNo)= '" & SelectName & "')"
-            m_search_VehicloNo = "((ETCData.VehicleNo)= '" & SelectName & "')"
+            Sql &= " AND((Val(ETCData.VehicleNo))= Val('" & SelectName & "'))"
+            m_search_VehicloNo = "((Val(ETCData.VehicleNo))= Val('" & SelectName & "'))"
             m_search_Driver = ""
         Else
             Sql &= " AND((ETCData.DriverName)= '" & SelectName & "')"
@@ -423,6 +425,7 @@ Public Class DriverTotalForm
         ' replaced by the current culture's date separator, and compared as text. Text order
         ' matches date order only while LandingDate holds the same zero-padded form.
         m_search_Date = "((ETCData.LandingDate) >= '" & StartDate & "') AND ((ETCData.LandingDate)<= '" & endDate & "' )"
+        m_search_DateText = "(" & StartDatePicker.Value.ToLongDateString() & "～" & EndDatePicker.Value.ToLongDateString() & ")"
         m_search_VehicloNo = ""
         m_search_Driver = ""
 
@@ -925,9 +928,8 @@ Public Class DriverTotalForm
                                     "ETC Reborn", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
-                ' The header shows the pickers' current dates, while the query uses the range from
-                ' the last search.
-                Report.SetValue("SetItemValue", "レポート1.セクション1.DateText", "(" & StartDatePicker.Value.ToLongDateString() & "～" & EndDatePicker.Value.ToLongDateString() & ")")
+                ' The header shows the range of the last search, as the query does.
+                Report.SetValue("SetItemValue", "レポート1.セクション1.DateText", m_search_DateText)
                 Report.SetValue("SetItemValue", "レポート1.セクション1.NameLabel", NameTitle)
                 Report.SetValue("SetItemValue", "レポート1.セクション1.TitleText", "【" & title & "】")
                 ' The report runs its own query on the same connection string; the grid's rows are
@@ -960,7 +962,7 @@ Public Class DriverTotalForm
                       " Sum(IIf([DemandType]=2,ETCData.ChargeToll,0)) AS CompanyToll," &
                       " Sum(IIf([DemandType]=3,ETCData.ChargeToll,0)) AS OtherToll," &
                       " Sum(IIf([PaymentType]=1,ETCData.ChargeToll,0)) AS PaymentToll " &
-                      " From ETCData Where  " & condition & "  GROUP BY ETCData.VehicleNo ORDER BY " & m_sort_Total_Toll & ";"
+                      " From ETCData Where  " & condition & "  GROUP BY ETCData.VehicleNo, format(ETCData.VehicleNo,""0000"") ORDER BY " & m_sort_Total_Toll & ";"
             Else
                 sql = "Select Count(ETCData.[No]) As TotalNumber, " &
                     "ETCData.DriverName as Name, " &
@@ -981,7 +983,7 @@ Public Class DriverTotalForm
                     Exit Sub
                 End If
 
-                Report.SetValue("SetItemValue", "レポート1.セクション1.DateText", "(" & StartDatePicker.Value.ToLongDateString() & "～" & EndDatePicker.Value.ToLongDateString() & ")")
+                Report.SetValue("SetItemValue", "レポート1.セクション1.DateText", m_search_DateText)
                 Report.SetValue("SetItemValue", "レポート1.セクション1.NameLabel", NameTitle)
                 Report.SetValue("SetItemValue", "レポート1.セクション1.TitleText", "【" & title & "】")
                 Report.SetValue("SetDataDbCommand", "データ1", LocalCn.ConnectionString, sql, 0)
@@ -1055,7 +1057,7 @@ Public Class DriverTotalForm
                     Exit Sub
                 End If
 
-                Report.SetValue("SetItemValue", "レポート1.セクション1.DateText", "(" & StartDatePicker.Value.ToLongDateString() & "～" & EndDatePicker.Value.ToLongDateString() & ")")
+                Report.SetValue("SetItemValue", "レポート1.セクション1.DateText", m_search_DateText)
                 Report.SetValue("SetItemValue", "レポート1.セクション1.NameText", HeaderStr)
                 Report.SetValue("SetItemValue", "レポート1.セクション1.TitleText", "【" & title & "】")
                 Report.SetValue("SetDataDbCommand", "データ1", LocalCn.ConnectionString, sql, 0)
@@ -1116,7 +1118,7 @@ Public Class DriverTotalForm
                 m_sort_Total_ALL = "iif(Sum(ETCData.ChargeOriginal)=0,0, ( Sum(ETCData.ChargeDiscount) / Sum(ETCData.ChargeOriginal))*-100)"
             ElseIf DataGrid.SortedColumn.Index = Col_Total_ALL.Name Then
                 If m_FormType = FormTypes.VehileNo Then
-                    m_sort_Total_ALL = "ETCData.VehicleNo"
+                    m_sort_Total_ALL = "format(ETCData.VehicleNo,""0000"")"
                 Else
                     m_sort_Total_ALL = "ETCData.DriverName"
                 End If
@@ -1147,7 +1149,7 @@ Public Class DriverTotalForm
                 m_sort_Total_Toll = "Sum(IIf([PaymentType]=1,ETCData.ChargeToll,0))"
             ElseIf DataGrid.SortedColumn.Index = Col_Total_Toll.Name Then
                 If m_FormType = FormTypes.VehileNo Then
-                    m_sort_Total_Toll = "ETCData.VehicleNo"
+                    m_sort_Total_Toll = "format(ETCData.VehicleNo,""0000"")"
                 Else
                     m_sort_Total_Toll = "ETCData.DriverName"
                 End If
@@ -1163,9 +1165,19 @@ Public Class DriverTotalForm
             End If
         Else
             ' A detail column's DataPropertyName is the field name from the query, so it goes
-            ' straight into ORDER BY. The date, time and vehicle keys after it break ties the same
-            ' way as the default order.
-            m_sort_Detail = DataGrid.SortedColumn.DataPropertyName
+            ' straight into ORDER BY; a mark's alias is not a field, so its expression goes instead.
+            ' The date, time and vehicle keys after it break ties the same way as the default order.
+            If DataGrid.SortedColumn.Index = Col_Detail.Demand Then
+                m_sort_Detail = "iif(ETCData.DemandType=1,'●')"
+            ElseIf DataGrid.SortedColumn.Index = Col_Detail.Demand_Company Then
+                m_sort_Detail = "iif(ETCData.DemandType=2,'●')"
+            ElseIf DataGrid.SortedColumn.Index = Col_Detail.Demand_Other Then
+                m_sort_Detail = "iif(ETCData.DemandType=3,'●')"
+            ElseIf DataGrid.SortedColumn.Index = Col_Detail.Payment Then
+                m_sort_Detail = "iif(ETCData.PaymentType=1,'▲')"
+            Else
+                m_sort_Detail = DataGrid.SortedColumn.DataPropertyName
+            End If
             If DataGrid.SortOrder = SortOrder.Descending Then
                 m_sort_Detail &= " DESC"
             End If

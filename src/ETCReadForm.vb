@@ -109,7 +109,10 @@ Public Class ETCReadForm
                 result = wbForm.ReadStart
                 ' The first account that does not finish normally (None) stops the loop. Later
                 ' accounts are skipped and that account's counts are not added.
-                If result <> WebForm.ReadResultTypes.None Then Exit While
+                If result <> WebForm.ReadResultTypes.None Then
+                    If wbForm IsNot Nothing Then wbForm.Close()
+                    Exit While
+                End If
                 readNewRecord += wbForm.NewRecord
                 readOverlapRecord += wbForm.OverlapRecord
                 deleteSyncRecord += wbForm.DeleteSyncRecord
@@ -700,8 +703,9 @@ Public Class ETCReadForm
         ' DoEvents lets the form repaint and process the cancel button click while the read is
         ' running.
         Application.DoEvents()
-        ' wbForm is set to Nothing between accounts and after cancelling, so this must only run
-        ' while a read is in progress.
+        ' wbForm is set to Nothing between accounts and after cancelling, which the DoEvents above
+        ' may have just done.
+        If wbForm Is Nothing Then Exit Sub
         ReadStatusLabel.Text = wbForm.ReadStatus
         ' The count suffix is added when either value is present, giving text like (3/10).
         If wbForm.ReadTotalNum <> "" OrElse wbForm.ReadCourseNum <> 0 Then

@@ -38,6 +38,7 @@ Public Partial Class ETCSearchForm
     Private m_search_VehicloNo As String
     Private m_search_Driver As String
     Private m_search_Date As String
+    Private m_search_DateText As String
 
     Private m_sort As String
     Private m_sortCondition As String
@@ -88,6 +89,8 @@ Public Partial Class ETCSearchForm
 
         '表示の基本はＩＣ利用日で降順
         Dim search As String = ""
+        ' Every search comes here, so the printout's header keeps the range that was searched.
+        Me.m_search_DateText = "(" + Me.StartDatePicker.Value.ToLongDateString() + "～" + Me.EndDatePicker.Value.ToLongDateString() + ")"
 
 
         ' Every query in this form keeps only rows with Fg 0. Each optional condition starts with
@@ -1010,8 +1013,7 @@ Public Partial Class ETCSearchForm
             End If
             rp.SetValue(
                 "SetItemValue", "レポート1.セクション1.DateText",
-                "(" + Me.StartDatePicker.Value.ToLongDateString() + "～" +
-                Me.EndDatePicker.Value.ToLongDateString() + ")")
+                Me.m_search_DateText)
 
             rp.SetValue("SetItemValue", "レポート1.セクション1.SearchText", searchText)
 
@@ -1194,6 +1196,15 @@ Public Partial Class ETCSearchForm
             orderby = "Val(ETCData.VehicleNo)"
         ElseIf DataGrid.SortedColumn.Index = Col.IndicationDistance Then
             orderby = "Val(ETCData.IndicationDistance)"
+        ElseIf DataGrid.SortedColumn.Index = Col.Demand Then
+            ' A mark's alias is not a field that ORDER BY knows, so its expression goes instead.
+            orderby = "iif(ETCData.DemandType=1,'●')"
+        ElseIf DataGrid.SortedColumn.Index = Col.Demand_Company Then
+            orderby = "iif(ETCData.DemandType=2,'●')"
+        ElseIf DataGrid.SortedColumn.Index = Col.Demand_Other Then
+            orderby = "iif(ETCData.DemandType=3,'●')"
+        ElseIf DataGrid.SortedColumn.Index = Col.Payment Then
+            orderby = "iif(ETCData.PaymentType=1,'▲')"
         Else
             orderby = DataGrid.SortedColumn.DataPropertyName
         End If

@@ -170,7 +170,8 @@ Public Class MDIParentForm
             ' asking.
             System.IO.File.Copy(Common.LocalDBFile, sfd.FileName, True)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "ETC Reborn")
+            Exit Sub
         End Try
 
 
@@ -230,7 +231,9 @@ Public Class MDIParentForm
                 '上書きコピー
                 System.IO.File.Copy(ofd.FileName, Common.LocalDBFile, True)
             Catch ex As Exception
-
+                Common.LocalCn.Open()
+                MessageBox.Show(ex.Message, "ETC Reborn")
+                Exit Sub
             End Try
 
             Common.LocalCn.Open()

@@ -17,9 +17,9 @@ Public Class MainForm
             Dim F_Login As New LoginForm
             F_Login.ShowDialog()
             If F_Login.OKFlg = False Then
-                ' Application.Exit does not leave this handler, so the steps below still run after
-                ' a cancelled login.
+                ' Application.Exit does not leave this handler, so it is left here.
                 Application.Exit()
+                Exit Sub
             End If
             F_Login.Dispose()
         End If
@@ -46,11 +46,13 @@ Public Class MainForm
                 Else
                     Application.Exit()
                 End If
+                Exit Sub
             End If
         Else
             If DB.Initialize_LocalDB = False Then
                 MessageBox.Show("エラーコード：" & ErrorCode.GetErrorCode() & Environment.NewLine & Environment.NewLine & "「ETC Reborn」の起動に失敗しました。" & Environment.NewLine & "販売元に問い合わせをしてください。", "ETC Reborn", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Application.Exit()
+                Exit Sub
             End If
         End If
 
@@ -191,8 +193,9 @@ Public Class MainForm
     ''' </summary>
     Private Sub LocalDBExecute(ByVal sql As String)
         Try
-            Dim cmd As OleDbCommand = New OleDbCommand(sql, Common.LocalCn)
-            cmd.ExecuteNonQuery()
+            Using cmd As OleDbCommand = New OleDbCommand(sql, Common.LocalCn)
+                cmd.ExecuteNonQuery()
+            End Using
         Catch ex As Exception
         End Try
     End Sub

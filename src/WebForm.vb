@@ -210,7 +210,7 @@ Public Class WebForm
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Application.DoEvents()
         While wb.IsBusy OrElse wb.ReadyState <> WebBrowserReadyState.Complete
-            If sw.Elapsed.Seconds > Settings.Instance.TimeOut Then
+            If sw.Elapsed.TotalSeconds > Settings.Instance.TimeOut Then
                 Exit While
             End If
 
@@ -793,7 +793,11 @@ Public Class WebForm
         Dim IndicationTime As String = ""
         Dim IndicationDistance As String = ""
         If Settings.Instance.IndicationViewType = IndicationViewTypes.View_Enable Then
-            GetIndication(ms, IndicationTime, IndicationDistance)
+            ' A route service that fails leaves the "-" values GetIndication starts with.
+            Try
+                GetIndication(ms, IndicationTime, IndicationDistance)
+            Catch ex As Exception
+            End Try
             ms.IndicationTime = IndicationTime
             ms.IndicationDistance = IndicationDistance
         End If
@@ -953,8 +957,15 @@ Public Class WebForm
         m_ReadProgress = 0
 
         m_ReadStatus = "ログイン中"
-        ' The result of Login is not checked here.
-        Me.Login()
+        If (Me.Login() = False) Then
+            ErrorCode.LastError = ErrorCode.ErrorType.WB_Connect
+            MessageBox.Show("エラーコード：" & ErrorCode.GetErrorCode & System.Environment.NewLine &
+            System.Environment.NewLine &
+            "ETC利用データの読込に失敗しました。" & System.Environment.NewLine &
+            "インターネットに接続されているかご確認ください",
+            "ETC Reborn", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return ReadResultTypes.ReadStop
+        End If
 
         m_ReadProgress += 1
 

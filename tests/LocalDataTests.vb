@@ -20,8 +20,13 @@ Public Class LocalDataTests
                              df.CardNoText.Text = "1234"
                              df.RegistButton.PerformClick()
                              listed = String.Join("|", df.DataGrid(1, 0).Value, df.DataGrid(2, 0).Value, df.DataGrid(3, 0).Value)
+                             df.DriverNameText.Text = "佐藤"
+                             df.RegistButton.PerformClick()
                              df.DataGrid.CurrentCell = df.DataGrid(1, 0)
                              df.EditButton.PerformClick()
+                             ' Another driver deleted while 山田 is edited.
+                             df.DataGrid.CurrentCell = df.DataGrid(1, 1)
+                             df.DeleteButton.PerformClick()
                              df.DriverNameText.Text = "山田太郎"
                              df.RegistButton.PerformClick()
                              changed = df.DataGrid(1, 0).Value.ToString()
@@ -38,6 +43,7 @@ Public Class LocalDataTests
             Assert.Equal(0, afterDelete)
             ' Deleting only hides the row (Fg=1).
             Assert.Equal(1L, Scalar("SELECT Count(*) FROM Driver WHERE Fg=1 AND DriverName='山田太郎'"))
+            Assert.Equal(1L, Scalar("SELECT Count(*) FROM Driver WHERE Fg=1 AND DriverName='佐藤'"))
         End Using
     End Sub
 
@@ -81,6 +87,26 @@ Public Class LocalDataTests
             mdi.RestreMenu.PerformClick()
             Assert.True(d.Saw("復元に成功しました"))
             Assert.Equal("24/03/01", String.Join("|", LandingDates()))
+
+            ' A copy that fails (the chosen folder or file gone by then) gives its error.
+            d.Messages.Clear()
+            Dim gone As String = Path.Combine(Path.GetTempPath(), "etcreborn_gone")
+            Directory.CreateDirectory(gone)
+            d.OnDialog = Sub(f)
+                             Dialogs.ChooseFile(mdi.sfd, Path.Combine(gone, "x.bak"))
+                             Directory.Delete(gone)
+                         End Sub
+            mdi.BackUpMenu.PerformClick()
+            d.OnDialog = Sub(f) Dialogs.ChooseFile(mdi.ofd, backup)
+            d.Answer = Function(text)
+                           If text.Contains("本当に復元してよろしいですか") Then File.Delete(backup)
+                           Return DialogResult.Yes
+                       End Function
+            mdi.RestreMenu.PerformClick()
+            Assert.False(d.Saw("に成功しました"), String.Join("/", d.Messages))
+            Assert.True(d.Saw(Path.Combine(gone, "x.bak")), String.Join("/", d.Messages))
+            Assert.True(d.Saw(backup), String.Join("/", d.Messages))
+            Assert.Equal(ConnectionState.Open, Common.LocalCn.State)
         End Using
     End Sub
 

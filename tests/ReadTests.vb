@@ -67,11 +67,13 @@ Public Class ReadTests
                 StartBehindLogin(d, cloud:=True)
                 Dim cmd As New SqlClient.SqlCommand("UPDATE Nexco SET PassWord='wrong' WHERE UserID='credit01';", Common.CloudCn)
                 cmd.ExecuteNonQuery()
+                ' The route API out of reach: a proxy that nothing answers, passed by the site.
+                Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:9", True)
                 Dim r = OpenRead()
                 r.ReadStartButton.PerformClick()
                 Assert.True(d.Saw("ユーザーID【credit01】のETC利用データの読込に失敗しました。" & Environment.NewLine & "ユーザーIDまたはパスワードに誤りがあります。"))
                 Assert.Equal("", r.ReadRecordLabel.Text)
-                Assert.Equal(7L, Scalar("SELECT Count(*) FROM ETCData"))
+                Assert.Equal(7L, Scalar("SELECT Count(*) FROM ETCData WHERE IndicationTime='-'"))
 
                 ' Cancel while the first account is read.
                 TestData.Execute("DELETE FROM ETCData")
@@ -133,6 +135,13 @@ Public Class ReadTests
                 Next
                 s.CertificateButton.PerformClick()
                 Assert.True(d.Saw("ETC利用データが見つからないため、利用証明書の発行ができませんでした。"))
+
+                ' A login page out of reach gives the connection error.
+                d.Messages.Clear()
+                ETCReborn.Settings.Instance.LoginURL = "http://127.0.0.1:9/etc/R"
+                s.CertificateButton.PerformClick()
+                Assert.Equal(1, d.Messages.Count)
+                Assert.Contains("インターネットに接続されているかご確認ください", d.Messages(0))
             End Using
         Finally
             site.Stop()

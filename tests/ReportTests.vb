@@ -34,6 +34,8 @@ Public Class ReportTests
             s.VehicleNoSearchButton.PerformClick()
             Dim range = "(" & s.StartDatePicker.Value.ToLongDateString() & "～" & s.EndDatePicker.Value.ToLongDateString() & ")"
 
+            ' A date moved without a new search leaves the printout's period as searched.
+            s.StartDatePrevButton.PerformClick()
             s.ReportButton.PerformClick()
             Assert.Equal("利用履歴一覧表|SearchList.wfd|DateText=" & range & ",SearchText=車番：  12,DemandOriginal=車番：  12|2", Printed())
 
@@ -60,6 +62,8 @@ Public Class ReportTests
             OpenForm(Of MainForm).VehicleTotalButton.PerformClick()
             t = OpenForm(Of DriverTotalForm)()
             t.TotalViewTollRadio.PerformClick()
+            ' A month moved without a new search leaves the printout's period as searched.
+            t.DatePrevButton.PerformClick()
             t.ReportButton.PerformClick()
             Assert.Equal("車番別集計表|DriverTotalList.wfd|DateText=" & range & ",NameLabel=車番,TitleText=【車番別集計表】|2", Printed())
 

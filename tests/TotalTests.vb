@@ -74,6 +74,13 @@ Public Class TotalTests
 
             CellDoubleClick(t.DataGrid, AllName, 1)
             Assert.Equal("12|12", ColumnValues(t.DataGrid, 5))
+
+            ' A number stored with leading zeros shows as its value and still opens its trips.
+            AddRow(Today, "0007", 700)
+            t.DateSearchButton.PerformClick()
+            Assert.Equal("5|7|12", ColumnValues(t.DataGrid, AllName))
+            CellDoubleClick(t.DataGrid, AllName, 1)
+            Assert.Equal("0007", ColumnValues(t.DataGrid, 5))
         End Using
     End Sub
 
