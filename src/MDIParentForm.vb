@@ -231,12 +231,11 @@ Public Class MDIParentForm
                 '上書きコピー
                 System.IO.File.Copy(ofd.FileName, Common.LocalDBFile, True)
             Catch ex As Exception
-                Common.LocalCn.Open()
                 MessageBox.Show(ex.Message, "ETC Reborn")
                 Exit Sub
+            Finally
+                Common.LocalCn.Open()
             End Try
-
-            Common.LocalCn.Open()
 
             MessageBox.Show("復元に成功しました。",
                                "ETC Reborn",
