@@ -940,7 +940,7 @@ Public Class DriverTotalForm
                 Report.ForeGround(title)
                 Report.SetValue("visible", True)
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, "ETC Reborn")
             End Try
         ElseIf m_ViewType = ViewTypes.Total_Toll Then
             condition = "((ETCData.Fg)=0)"
@@ -992,7 +992,7 @@ Public Class DriverTotalForm
                 Report.ForeGround(title)
                 Report.SetValue("visible", True)
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, "ETC Reborn")
             End Try
         Else
             ' The detail printout reuses the name filter set by GridView_Detail.
@@ -1066,7 +1066,7 @@ Public Class DriverTotalForm
                 Report.ForeGround(title)
                 Report.SetValue("visible", True)
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, "ETC Reborn")
             End Try
         End If
     End Sub

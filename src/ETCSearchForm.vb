@@ -1028,7 +1028,7 @@ Public Partial Class ETCSearchForm
             rp.ForeGround(title)
             rp.SetValue("visible", True)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "ETC Reborn")
         End Try
 
 
