@@ -298,12 +298,7 @@ Public Class WebForm
 
         ' A login failure returns ReadStop, while the failures below return ReadContinue.
         If (Me.Login() = False) Then
-            ErrorCode.LastError = ErrorCode.ErrorType.WB_Connect
-            MessageBox.Show("エラーコード：" & ErrorCode.GetErrorCode & System.Environment.NewLine &
-            System.Environment.NewLine &
-            "ETC利用データの読込に失敗しました。" & System.Environment.NewLine &
-            "インターネットに接続されているかご確認ください",
-            "ETC Reborn", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ShowConnectError()
             Return ReadResultTypes.ReadStop
         End If
 
@@ -363,6 +358,16 @@ Public Class WebForm
         Else
             m_CardType = CardTypes.Corprate
         End If
+    End Sub
+
+    ''' <summary>The error shown when the site's login fails: no connection.</summary>
+    Private Sub ShowConnectError()
+        ErrorCode.LastError = ErrorCode.ErrorType.WB_Connect
+        MessageBox.Show("エラーコード：" & ErrorCode.GetErrorCode & System.Environment.NewLine &
+        System.Environment.NewLine &
+        "ETC利用データの読込に失敗しました。" & System.Environment.NewLine &
+        "インターネットに接続されているかご確認ください",
+        "ETC Reborn", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     Private Function ReadAcquistition() As ReadResultTypes
@@ -958,12 +963,7 @@ Public Class WebForm
 
         m_ReadStatus = "ログイン中"
         If (Me.Login() = False) Then
-            ErrorCode.LastError = ErrorCode.ErrorType.WB_Connect
-            MessageBox.Show("エラーコード：" & ErrorCode.GetErrorCode & System.Environment.NewLine &
-            System.Environment.NewLine &
-            "ETC利用データの読込に失敗しました。" & System.Environment.NewLine &
-            "インターネットに接続されているかご確認ください",
-            "ETC Reborn", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ShowConnectError()
             Return ReadResultTypes.ReadStop
         End If
 
