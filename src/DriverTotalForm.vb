@@ -120,9 +120,9 @@ Public Class DriverTotalForm
             m_sort_Total_ALL = "ETCData.DriverName"
         End If
 
-        ' The saved view type picks the first grid: 1 means toll-only, anything else the full
+        ' The saved view type picks the first grid: Toll means toll-only, anything else the full
         ' view.
-        If Settings.Instance.TotalFormViewType = 1 Then
+        If Settings.Instance.TotalFormViewType = TotalFormViewTypes.Toll Then
             m_ViewType = ViewTypes.Total_Toll
             GridView_Total_Toll()
         Else
@@ -153,7 +153,7 @@ Public Class DriverTotalForm
 
         ' Setting Checked in code raises no Click, so this neither reloads the grid nor saves the
         ' setting.
-        If Settings.Instance.TotalFormViewType = 1 Then
+        If Settings.Instance.TotalFormViewType = TotalFormViewTypes.Toll Then
             TotalViewTollRadio.Checked = True
         Else
             TotalViewALLRadio.Checked = True
@@ -1196,11 +1196,11 @@ Public Class DriverTotalForm
         If TotalViewALLRadio.Checked = True Then
             m_ViewType = ViewTypes.Total_ALL
             GridView_Total_ALL()
-            Settings.Instance.TotalFormViewType = 0
+            Settings.Instance.TotalFormViewType = TotalFormViewTypes.All
         Else
             m_ViewType = ViewTypes.Total_Toll
             GridView_Total_Toll()
-            Settings.Instance.TotalFormViewType = 1
+            Settings.Instance.TotalFormViewType = TotalFormViewTypes.Toll
         End If
         Settings.SaveSettingFile()
 

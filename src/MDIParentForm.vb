@@ -37,11 +37,10 @@ Public Class MDIParentForm
         ' 接続情報反映
         '-----------------------------------
         ConnectTypeStatus.Text = "接続タイプ："
-        ' NetworkType 1 means server and 2 means client. Any other value, including 0, shows
-        ' standalone.
-        If Settings.Instance.NetworkType = 1 Then
+        ' A parent shows as server and a child as client. Any other value shows standalone.
+        If Settings.Instance.NetworkType = NetworkTypes.Parent Then
             ConnectTypeStatus.Text &= "サーバー"
-        ElseIf Settings.Instance.NetworkType = 2 Then
+        ElseIf Settings.Instance.NetworkType = NetworkTypes.Child Then
             ConnectTypeStatus.Text &= "クライアント"
         Else
             ConnectTypeStatus.Text &= "スタンドアロン"

@@ -25,7 +25,7 @@ Public Class MainForm
         End If
 
         'DBの初期化
-        If Settings.Instance.NetworkType = 2 Then
+        If Settings.Instance.NetworkType = NetworkTypes.Child Then
             If DB.Initialize_NetWorkDB = False Then
                 Dim ErrMessage As String = ""
                 ErrMessage = "エラーコード：" & ErrorCode.GetErrorCode() & Environment.NewLine & Environment.NewLine
