@@ -38,27 +38,27 @@ Public NotInheritable Class AccountForm
             .Rows.AddCopies(0, [Enum].GetNames(GetType(Row)).Length() - 1)
         End With
 
-        DataGrid(0, 0).Value = "ログイン情報"
-        DataGrid(1, 0).Value = ""
+        DataGrid(0, Row.AccountHeader).Value = "ログイン情報"
+        DataGrid(1, Row.AccountHeader).Value = ""
 
-        DataGrid(0, 1).Value = "会社コード"
-        DataGrid(1, 1).Value = Login.CompanyCode
+        DataGrid(0, Row.CompanyCode).Value = "会社コード"
+        DataGrid(1, Row.CompanyCode).Value = Login.CompanyCode
 
-        DataGrid(0, 2).Value = "会社名"
-        DataGrid(1, 2).Value = Login.CompanyName
+        DataGrid(0, Row.CompanyName).Value = "会社名"
+        DataGrid(1, Row.CompanyName).Value = Login.CompanyName
 
-        DataGrid(0, 3).Value = "デバイスコード"
-        DataGrid(1, 3).Value = Login.DeviceCode
+        DataGrid(0, Row.DeviceCode).Value = "デバイスコード"
+        DataGrid(1, Row.DeviceCode).Value = Login.DeviceCode
 
-        DataGrid(0, 4).Value = "デバイスコード登録状況"
-        DataGrid(1, 4).Value = ""
+        DataGrid(0, Row.DeviceRegistHeader).Value = "デバイスコード登録状況"
+        DataGrid(1, Row.DeviceRegistHeader).Value = ""
 
-        DataGrid(0, 5).Value = "登録可能デバイスコード数"
-        DataGrid(1, 5).Value = Login.GetDeviceRegistNum()
+        DataGrid(0, Row.DeviceRegistNum).Value = "登録可能デバイスコード数"
+        DataGrid(1, Row.DeviceRegistNum).Value = Login.GetDeviceRegistNum()
 
 
-        DataGrid(0, 6).Value = "デバイスコード"
-        DataGrid(1, 6).Value = "登録PC名"
+        DataGrid(0, Row.DeviceCodeHeader).Value = "デバイスコード"
+        DataGrid(1, Row.DeviceCodeHeader).Value = "登録PC名"
 
         Dim sSQL As String = "SELECT Device.DeviceCode,Device.PCName From Device where Device.CloudID=@CloudID and Device.Fg=0;"
 
@@ -75,8 +75,8 @@ Public NotInheritable Class AccountForm
             While dr.Read
                 DataGrid.Rows.Add()
 
-                DataGrid(0, 6 + i_GridRowNo).Value = dr("DeviceCode").ToString
-                DataGrid(1, 6 + i_GridRowNo).Value = dr("PCName").ToString
+                DataGrid(0, Row.DeviceCodeHeader + i_GridRowNo).Value = dr("DeviceCode").ToString
+                DataGrid(1, Row.DeviceCodeHeader + i_GridRowNo).Value = dr("PCName").ToString
 
                 i_GridRowNo += 1
             End While
@@ -93,8 +93,8 @@ Public NotInheritable Class AccountForm
 
         ' This tints exactly the three header rows: AccountHeader, DeviceRegistHeader and
         ' DeviceCodeHeader.
-        If Not (e.RowIndex <> Row.AccountHeader AndAlso _
-            e.RowIndex <> Row.DeviceRegistHeader) OrElse _
+        If e.RowIndex = Row.AccountHeader OrElse _
+            e.RowIndex = Row.DeviceRegistHeader OrElse _
             e.RowIndex = Row.DeviceCodeHeader Then
             e.CellStyle.BackColor = _
                 ColorTranslator.FromOle(RGB(192, 255, 192))

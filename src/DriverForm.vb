@@ -57,7 +57,7 @@ Public Class DriverForm
 
             .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
             ' The No column is hidden but still read by the edit and delete handlers.
-            .Columns.Item(0).Visible = False
+            .Columns.Item(Col_Driver.No).Visible = False
 
             'ソートの種類
             For i As Integer = 0 To .ColumnCount - 1

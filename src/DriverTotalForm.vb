@@ -284,21 +284,21 @@ Public Class DriverTotalForm
             Dim DirverTable As DataTable = GetDriverTable()
             DrivingDataGridViewCmCol.Items.Clear()
             DrivingDataGridViewCmCol.DataSource = DirverTable
-            DrivingDataGridViewCmCol.DataPropertyName = DT.Columns(6).ColumnName
+            DrivingDataGridViewCmCol.DataPropertyName = DT.Columns(Col_Detail.DriverName).ColumnName
             DrivingDataGridViewCmCol.Name = "乗務員名"
             DrivingDataGridViewCmCol.DisplayStyleForCurrentCellOnly = True
 
             ' Cell values are matched against the first column of the driver table. A stored name
             ' missing from that list raises DataError.
             DrivingDataGridViewCmCol.DisplayMember = DirverTable.Columns(0).ColumnName
-            ' The combo column goes in at index 6, which pushes the generated DriverName column to
-            ' 7, where it is removed. Col_Detail.DriverName therefore still points at 6. Its Name
-            ' "乗務員名" is what CellEndEdit checks before writing.
-            .Columns.Insert(6, DrivingDataGridViewCmCol)
-            .Columns.RemoveAt(7)
+            ' The combo column goes in at Col_Detail.DriverName, which pushes the generated
+            ' DriverName column one place on, where it is removed. Its Name "乗務員名" is what
+            ' CellEndEdit checks before writing.
+            .Columns.Insert(Col_Detail.DriverName, DrivingDataGridViewCmCol)
+            .Columns.RemoveAt(Col_Detail.DriverName + 1)
             ' The combo is bound to the record's DriverName field; it is named so before the insert
             ' too, since Mono binds a column only when it is added.
-            .Columns(Col_Detail.DriverName).DataPropertyName = DT.Columns(6).ColumnName
+            .Columns(Col_Detail.DriverName).DataPropertyName = DT.Columns(Col_Detail.DriverName).ColumnName
             .Columns(Col_Detail.DriverName).ReadOnly = False
             .Columns(Col_Detail.DriverName).SortMode = DataGridViewColumnSortMode.Automatic
 

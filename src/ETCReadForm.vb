@@ -261,19 +261,18 @@ Public Class ETCReadForm
             combo.Items.Clear()
             combo.DataSource = driver
             ' The combo is bound to the driver table and shows its first column.
-            combo.DataPropertyName = sqlTable.Columns(8).ColumnName
+            combo.DataPropertyName = sqlTable.Columns(Col.DriverName).ColumnName
             combo.Name = "乗務員名"
             combo.DisplayStyleForCurrentCellOnly = True
             combo.DisplayMember = driver.Columns(0).ColumnName
-            ' Insert the combo at index 8 and then drop the bound text column, which the insert
-            ' pushed to index 9. Index 8 must stay equal to Col.DriverName. CellEndEdit recognises
-            ' the combo by the name 乗務員名.
-            .Columns.Insert(8, combo)
-            .Columns.RemoveAt(9)
-            .Columns(8).DataPropertyName = sqlTable.Columns(8).ColumnName
-            .Columns(8).ReadOnly = False
-            .Columns(8).SortMode = DataGridViewColumnSortMode.Automatic
-            .Columns(8).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            ' Insert the combo at Col.DriverName and then drop the bound text column, which the
+            ' insert pushed one place on. CellEndEdit recognises the combo by the name 乗務員名.
+            .Columns.Insert(Col.DriverName, combo)
+            .Columns.RemoveAt(Col.DriverName + 1)
+            .Columns(Col.DriverName).DataPropertyName = sqlTable.Columns(Col.DriverName).ColumnName
+            .Columns(Col.DriverName).ReadOnly = False
+            .Columns(Col.DriverName).SortMode = DataGridViewColumnSortMode.Automatic
+            .Columns(Col.DriverName).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
             'カラムには横幅がデータに合わせて自動調整できる機能がある一方で、ユーザー操作によってカラムの横幅を勝手に変更してしまう
             '※日付が３行になったり、車番が３行になったり、片局まで長いため

@@ -167,61 +167,61 @@ Public Partial Class ETCSearchForm
             Next
             ' Column 0 is the record key. It stays in the grid, hidden, because the double-click
             ' and the driver edit read it.
-            .Columns(0).Visible = False
+            .Columns(Col.No).Visible = False
             ' Columns 5 and 6 are the guide time and distance. The report picks a layout file
             ' based on the same setting.
             If Settings.Instance.IndicationViewType = IndicationViewTypes.View_Disable Then
-                .Columns(5).Visible = False
-                .Columns(6).Visible = False
+                .Columns(Col.IndicationTime).Visible = False
+                .Columns(Col.IndicationDistance).Visible = False
             End If
 
 
-            .Columns(1).HeaderText = "日付"
-            .Columns(2).HeaderText = "時間(自)"
-            .Columns(3).HeaderText = "時間(至)"
-            .Columns(4).HeaderText = "所要時間"
-            .Columns(5).HeaderText = "目安時間"
-            .Columns(6).HeaderText = "距離(km)"
-            .Columns(7).HeaderText = "車番"
-            .Columns(8).HeaderText = "乗務員名"
-            .Columns(9).HeaderText = "  利用IC(自)"
-            .Columns(10).HeaderText = "利用IC(至)"
-            .Columns(11).HeaderText = "割引前料金"
-            .Columns(12).HeaderText = "ETC割引額"
-            .Columns(13).HeaderText = "通行料金"
-            .Columns(14).HeaderText = "車種"
-            .Columns(15).HeaderText = "請求"
-            .Columns(16).HeaderText = "会社負担"
-            .Columns(17).HeaderText = "その他"
-            .Columns(18).HeaderText = "支払"
-            .Columns(19).HeaderText = "証明書"
+            .Columns(Col.LandingDate).HeaderText = "日付"
+            .Columns(Col.DepartTime).HeaderText = "時間(自)"
+            .Columns(Col.LandingTime).HeaderText = "時間(至)"
+            .Columns(Col.RequiredTime).HeaderText = "所要時間"
+            .Columns(Col.IndicationTime).HeaderText = "目安時間"
+            .Columns(Col.IndicationDistance).HeaderText = "距離(km)"
+            .Columns(Col.VehicleNo).HeaderText = "車番"
+            .Columns(Col.DriverName).HeaderText = "乗務員名"
+            .Columns(Col.Departure).HeaderText = "  利用IC(自)"
+            .Columns(Col.Landing).HeaderText = "利用IC(至)"
+            .Columns(Col.ChargeOriginal).HeaderText = "割引前料金"
+            .Columns(Col.ChargeDiscount).HeaderText = "ETC割引額"
+            .Columns(Col.ChargeToll).HeaderText = "通行料金"
+            .Columns(Col.VehicleType).HeaderText = "車種"
+            .Columns(Col.Demand).HeaderText = "請求"
+            .Columns(Col.Demand_Company).HeaderText = "会社負担"
+            .Columns(Col.Demand_Other).HeaderText = "その他"
+            .Columns(Col.Payment).HeaderText = "支払"
+            .Columns(Col.Certificate).HeaderText = "証明書"
 
-            .Columns(20).HeaderText = "カード番号"
-            .Columns(21).HeaderText = "備考"
+            .Columns(Col.CardNo).HeaderText = "カード番号"
+            .Columns(Col.Remarks).HeaderText = "備考"
 
-            .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(4).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(5).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(6).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            .Columns(7).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(14).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.LandingDate).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.DepartTime).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.LandingTime).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.RequiredTime).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.IndicationTime).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.IndicationDistance).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .Columns(Col.VehicleNo).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.VehicleType).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
-            .Columns(11).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            .Columns(11).DefaultCellStyle.Format = "c"
+            .Columns(Col.ChargeOriginal).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .Columns(Col.ChargeOriginal).DefaultCellStyle.Format = "c"
 
-            .Columns(12).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            .Columns(12).DefaultCellStyle.Format = "c"
+            .Columns(Col.ChargeDiscount).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .Columns(Col.ChargeDiscount).DefaultCellStyle.Format = "c"
 
-            .Columns(13).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            .Columns(13).DefaultCellStyle.Format = "c"
+            .Columns(Col.ChargeToll).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .Columns(Col.ChargeToll).DefaultCellStyle.Format = "c"
 
-            .Columns(15).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(16).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(17).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(18).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Columns(20).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .Columns(Col.Demand).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.Demand_Company).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.Demand_Other).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.Payment).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.CardNo).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
             '乗務員のデータテーブル
             Dim DriverCol As New DataGridViewComboBoxColumn
@@ -231,50 +231,50 @@ Public Partial Class ETCSearchForm
 
 
             DriverCol.DataSource = DriverTable
-            DriverCol.DataPropertyName = GridDt.Columns(8).ColumnName
+            DriverCol.DataPropertyName = GridDt.Columns(Col.DriverName).ColumnName
             DriverCol.Name = "乗務員名"
             DriverCol.DisplayStyleForCurrentCellOnly = True
-            DriverCol.DisplayMember = DriverTable.Columns(0).ColumnName
+            DriverCol.DisplayMember = DriverTable.Columns(Col.No).ColumnName
 
             ' Inserting the new column at 8 pushes the bound DriverName column to 9, so removing 9
             ' restores the indexes that Col relies on. The certificate column at 19 uses the same
             ' pattern.
-            .Columns.Insert(8, DriverCol)
-            .Columns.RemoveAt(9)
+            .Columns.Insert(Col.DriverName, DriverCol)
+            .Columns.RemoveAt(Col.DriverName + 1)
             ' The combo binds to the query's DriverName column; it is named so before the insert
             ' too, since Mono binds a column only when it is added.
-            .Columns(8).DataPropertyName = GridDt.Columns(8).ColumnName
-            .Columns(8).ReadOnly = False
-            .Columns(8).SortMode = DataGridViewColumnSortMode.Automatic
-            .Columns(8).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .Columns(Col.DriverName).DataPropertyName = GridDt.Columns(Col.DriverName).ColumnName
+            .Columns(Col.DriverName).ReadOnly = False
+            .Columns(Col.DriverName).SortMode = DataGridViewColumnSortMode.Automatic
+            .Columns(Col.DriverName).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
             '証明書情報
             Dim CertCol As New DataGridViewCheckBoxColumn
             CertCol.DataPropertyName = "証明書"
             CertCol.Name = "証明書"
 
-            .Columns.Insert(19, CertCol)
-            .Columns.RemoveAt(20)
+            .Columns.Insert(Col.Certificate, CertCol)
+            .Columns.RemoveAt(Col.Certificate + 1)
 
 
-            .Columns(1).Width = 70
-            .Columns(2).Width = 50
-            .Columns(3).Width = 50
-            .Columns(4).Width = 50
-            .Columns(5).Width = 50
-            .Columns(6).Width = 50
-            .Columns(7).Width = 50
-            .Columns(14).Width = 70
-            .Columns(8).Width = 100
-            .Columns(15).Width = 40
-            .Columns(16).Width = 40
-            .Columns(17).Width = 40
-            .Columns(18).Width = 40
-            .Columns(19).Width = 40
-            .Columns(20).Width = 100
-            .Columns(21).Width = 120
+            .Columns(Col.LandingDate).Width = 70
+            .Columns(Col.DepartTime).Width = 50
+            .Columns(Col.LandingTime).Width = 50
+            .Columns(Col.RequiredTime).Width = 50
+            .Columns(Col.IndicationTime).Width = 50
+            .Columns(Col.IndicationDistance).Width = 50
+            .Columns(Col.VehicleNo).Width = 50
+            .Columns(Col.VehicleType).Width = 70
+            .Columns(Col.DriverName).Width = 100
+            .Columns(Col.Demand).Width = 40
+            .Columns(Col.Demand_Company).Width = 40
+            .Columns(Col.Demand_Other).Width = 40
+            .Columns(Col.Payment).Width = 40
+            .Columns(Col.Certificate).Width = 40
+            .Columns(Col.CardNo).Width = 100
+            .Columns(Col.Remarks).Width = 120
 
-            .Columns(4).DefaultCellStyle.Font =
+            .Columns(Col.RequiredTime).DefaultCellStyle.Font =
                 New Font(Me.DataGrid.DefaultCellStyle.Font, Me.DataGrid.DefaultCellStyle.Font.Style Or FontStyle.Bold)
         End With
 
@@ -487,8 +487,8 @@ Public Partial Class ETCSearchForm
 
         Dim row As Integer = Me.DataGrid.SelectedCells(0).RowIndex
         Dim column As Integer = Me.DataGrid.SelectedCells(0).ColumnIndex
-        ' The record key is read from the hidden column 0.
-        Dim no As Integer = CInt(Me.DataGrid(0, Me.DataGrid.CurrentCell.RowIndex).Value)
+        ' The record key is read from the hidden No column.
+        Dim no As Integer = CInt(Me.DataGrid(Col.No, Me.DataGrid.CurrentCell.RowIndex).Value)
 
 
         ' The three demand marks are mutually exclusive. Setting one clears the other two, and
@@ -705,13 +705,13 @@ Public Partial Class ETCSearchForm
         Try
 
             If TypeOf e.Control Is DataGridViewComboBoxEditingControl Then
-                ' Column 8 is the driver combo column. The record No is kept in Tag so CellEndEdit
+                ' DriverName is the driver combo column. The record No is kept in Tag so CellEndEdit
                 ' updates the right row.
-                If grid.CurrentCell.OwningColumn.Index = 8 Then
+                If grid.CurrentCell.OwningColumn.Index = Col.DriverName Then
 
                     Me.dataGridViewComboBox = CType(e.Control, DataGridViewComboBoxEditingControl)
                     Me.dataGridViewComboBox.Name = grid.CurrentCell.OwningColumn.Name
-                    Me.dataGridViewComboBox.Tag = grid(0, grid.CurrentCell.RowIndex).Value
+                    Me.dataGridViewComboBox.Tag = grid(Col.No, grid.CurrentCell.RowIndex).Value
                 End If
             End If
         Catch ex As Exception
@@ -1235,7 +1235,7 @@ Public Partial Class ETCSearchForm
     ''' date changes.
     ''' </summary>
     Private Sub DataGrid_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs) Handles DataGrid.CellPainting
-        If (e.ColumnIndex = 1) Then
+        If (e.ColumnIndex = Col.LandingDate) Then
             e.AdvancedBorderStyle.Bottom = DataGridViewAdvancedCellBorderStyle.None
 
             If (e.RowIndex < 1 OrElse e.ColumnIndex < 0) Then Exit Sub
