@@ -118,9 +118,9 @@ Public Class OptionForm
 
         ' Only the read and URL settings are reset here; the network type and parent PC name keep
         ' their current values.
-        TimeOutText.Text = CStr(5)
-        TopURLText.Text = "http://www.etc-meisai.jp/"
-        LoginURLText.Text = "https://www2.etc-meisai.jp/etc/R?funccode=1013000000&nextfunc=1013000000"
+        TimeOutText.Text = CStr(TIMEOUT_DEFAULT)
+        TopURLText.Text = TOP_URL_DEFAULT
+        LoginURLText.Text = LOGIN_URL_DEFAULT
         IndicationDistanceCheck.Checked = True
         IndicationViewEnableCheck.Checked = True
 
