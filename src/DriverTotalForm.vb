@@ -805,7 +805,6 @@ Public Class DriverTotalForm
 
     Private Sub DataGrid_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DataGrid.EditingControlShowing
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
-        Dim row_No As Integer = 0
 
         Try
             If TypeOf e.Control Is DataGridViewComboBoxEditingControl Then

@@ -623,7 +623,6 @@ Public Class ETCReadForm
     End Sub
     Private Sub DataGrid_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DataGrid.EditingControlShowing
         Dim dataView As DataGridView = CType(sender, DataGridView)
-        Dim index As Integer = 0
         Try
             'コンボボックスコントロールを取得
             If TypeOf e.Control Is DataGridViewComboBoxEditingControl Then

@@ -700,7 +700,6 @@ Public Partial Class ETCSearchForm
         Handles DataGrid.EditingControlShowing
         'ドロップダウン内のアイテムが選択されたライクしたい
         Dim grid As DataGridView = CType(sender, DataGridView)
-        Dim datasourceIndex As Integer = 0
 
         Try
 
@@ -826,17 +825,17 @@ Public Partial Class ETCSearchForm
                     dr.Read()
 
                     Dim m As MeisaiStruct = New MeisaiStruct
-                    m.NexcoID = CStr(dr("NexcoID").ToString)
-                    m.CertificateNo = CStr(dr("CertificateNo").ToString)
-                    m.DepartDate = CStr(dr("DepartDate").ToString)
-                    m.LandingDate = CStr(dr("LandingDate").ToString)
-                    m.VehicleNo = CStr(dr("VehicleNo").ToString)
-                    m.CardNo = CStr(dr("CardNo").ToString)
-                    m.Departure = CStr(dr("Departure").ToString)
-                    m.Landing = CStr(dr("Landing").ToString)
+                    m.NexcoID = dr("NexcoID").ToString
+                    m.CertificateNo = dr("CertificateNo").ToString
+                    m.DepartDate = dr("DepartDate").ToString
+                    m.LandingDate = dr("LandingDate").ToString
+                    m.VehicleNo = dr("VehicleNo").ToString
+                    m.CardNo = dr("CardNo").ToString
+                    m.Departure = dr("Departure").ToString
+                    m.Landing = dr("Landing").ToString
                     m.DepartDateTime = CDate(dr("DepartDateTime"))
                     m.LandingDateTime = CDate(dr("LandingDateTime"))
-                    m.VehicleType = CStr(dr("VehicleType").ToString)
+                    m.VehicleType = dr("VehicleType").ToString
 
                     ' An entry whose fields fail to convert, such as a null DepartDateTime, is
                     ' left out of the list by the empty Catch.
@@ -1071,7 +1070,7 @@ Public Partial Class ETCSearchForm
             End If
 
             dr.Read()
-            UserPW = CStr(dr("Password").ToString)
+            UserPW = dr("Password").ToString
 
         Catch ex As Exception
 

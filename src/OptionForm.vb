@@ -225,8 +225,6 @@ Public Class OptionForm
     End Sub
 
     Private Sub NetworkParentPCCombo_Click(sender As Object, e As EventArgs) Handles NetworkParentPCCombo.Click
-        Dim CheckFlg As Boolean = False
-        Dim name As String = ""
         Dim c_sql As String
 
         c_sql = "SELECT Device.PCName From Device INNER Join IDTable ON Device.CloudID = IDTable.No " & _

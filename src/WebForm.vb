@@ -373,7 +373,6 @@ Public Class WebForm
     Private Function ReadAcquistition() As ReadResultTypes
         Dim IsLastPage As Boolean = False
         Dim IsLastMonth As Boolean = False
-        Dim blockNum As Integer = 0
 
         ' Works only from button positions: if the first button is not disabled, the second is
         ' clicked. Fewer than two buttons throws and gives ReadContinue.
@@ -997,7 +996,6 @@ Public Class WebForm
     Private Function ReadCertificate(Certificate As MeisaiStruct) As Boolean
         Dim IsLastPage As Boolean = False
         Dim IsLastMonth As Boolean = False
-        Dim blockNum As Integer = 0
 
         GotoLatestMonth()
 
