@@ -48,7 +48,7 @@ Public Partial Class ETCSearchForm
     ''' <summary>
     ''' Load only fills the combo lists. The grid is filled by the reset that the Shown event runs.
     ''' </summary>
-    Private Sub ETCReadForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ETCSearchForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Form_Initialize()
         Me.DataGrid.Focus()
     End Sub
@@ -1079,20 +1079,19 @@ Public Partial Class ETCSearchForm
         End Try
 
 
-        ' The loop below leaves max holding the earliest landing date and min the latest, because
-        ' max is replaced by any smaller date and min by any larger one. For landing dates on the
-        ' 1st, 5th and 3rd of a month, max ends on the 1st and min on the 5th.
-        Dim max As DateTime
+        ' The loop below leaves min holding the earliest landing date and max the latest. For
+        ' landing dates on the 1st, 5th and 3rd of a month, min ends on the 1st and max on the 5th.
         Dim min As DateTime
-        max = CDate(CertificateList(0).LandingDate)
+        Dim max As DateTime
         min = CDate(CertificateList(0).LandingDate)
+        max = CDate(CertificateList(0).LandingDate)
 
         For i = 1 To CertificateList.Count - 1
-            If DateTime.Compare(max, CDate(CertificateList(i).LandingDate)) > 0 Then
-                max = CDate(CertificateList(i).LandingDate)
-            End If
-            If DateTime.Compare(min, CDate(CertificateList(i).LandingDate)) < 0 Then
+            If DateTime.Compare(min, CDate(CertificateList(i).LandingDate)) > 0 Then
                 min = CDate(CertificateList(i).LandingDate)
+            End If
+            If DateTime.Compare(max, CDate(CertificateList(i).LandingDate)) < 0 Then
+                max = CDate(CertificateList(i).LandingDate)
             End If
         Next
         ' wbForm carries the user ID, password, selected entries and date range to the online
@@ -1105,8 +1104,8 @@ Public Partial Class ETCSearchForm
 
         ' StartDate gets the earliest and EndDate the latest selected landing date, so the
         ' requested range covers every selected trip.
-        wbForm.StartDate = max
-        wbForm.EndDate = min
+        wbForm.StartDate = min
+        wbForm.EndDate = max
         wbForm.AcquisitionType = WebForm.AcquisitionTypes.Certificate
 
         wbForm.Owner = Me
