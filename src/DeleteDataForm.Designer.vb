@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class DeleteDataFrom
+Partial Class DeleteDataForm
     Inherits System.Windows.Forms.Form
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
@@ -99,7 +99,7 @@ Partial Class DeleteDataFrom
         Me.DeleteButton.Text = "削除"
         Me.DeleteButton.UseVisualStyleBackColor = True
         '
-        'DeleteDataFrom
+        'DeleteDataForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 18.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -116,7 +116,7 @@ Partial Class DeleteDataFrom
         Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "DeleteDataFrom"
+        Me.Name = "DeleteDataForm"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "データ削除"
         Me.ResumeLayout(False)

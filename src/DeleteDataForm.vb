@@ -2,9 +2,9 @@
 ''' Deletes ETCData rows whose LandingDate lies in the picked range, both ends included, only after
 ''' the user confirms twice.
 ''' </summary>
-Public Class DeleteDataFrom
+Public Class DeleteDataForm
 
-    Private Sub DeleteDataFrom_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub DeleteDataForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartDatePicker.Value = Now
         EndDatePicker.Value = Now
     End Sub

@@ -249,7 +249,7 @@ Public Class MDIParentForm
         '-----------------------------------
         ' メニュー　データ削除表示
         '-----------------------------------
-        With New DeleteDataFrom
+        With New DeleteDataForm
             .ShowDialog()
             .Dispose()
         End With

@@ -57,7 +57,7 @@ Public Class LocalDataTests
             AddRow(#2024/03/03#, "1", 1000)
             AddRow(#2024/03/05#, "1", 1000)
             d.OnDialog = Sub(f)
-                             Dim dd = CType(f, DeleteDataFrom)
+                             Dim dd = CType(f, DeleteDataForm)
                              dd.StartDatePicker.Value = #2024/03/02#
                              dd.EndDatePicker.Value = #2024/03/03#
                              dd.DeleteButton.PerformClick()
