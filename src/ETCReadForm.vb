@@ -650,13 +650,13 @@ Public Class ETCReadForm
             '編集を行ったセルが"乗務員名"かどうか
             If dataView.CurrentCell.OwningColumn.Name = "乗務員名" Then
                 Dim sql = "UPDATE ETCData SET ETCData.DriverName = ?  WHERE (((ETCData.[No])= ?));"
-                ' driverNo holds the record No taken from Tag, not a driver number. The stored
-                ' value is the combo's display text.
-                Dim driverNo As Integer = CInt(dataGridViewComboBox.Tag)
+                ' recordNo is the record No taken from Tag. The stored value is the combo's
+                ' display text.
+                Dim recordNo As Integer = CInt(dataGridViewComboBox.Tag)
                 Try
                     Dim sqlCommand = New OleDb.OleDbCommand(sql, LocalCn)
                     sqlCommand.Parameters.AddWithValue("@DriverName", dataGridViewComboBox.Text)
-                    sqlCommand.Parameters.AddWithValue("@No", driverNo)
+                    sqlCommand.Parameters.AddWithValue("@No", recordNo)
                     sqlCommand.ExecuteNonQuery()
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "ETC Reborn")
