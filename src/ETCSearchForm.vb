@@ -234,7 +234,7 @@ Public Partial Class ETCSearchForm
             DriverCol.DataPropertyName = GridDt.Columns(Col.DriverName).ColumnName
             DriverCol.Name = "乗務員名"
             DriverCol.DisplayStyleForCurrentCellOnly = True
-            DriverCol.DisplayMember = DriverTable.Columns(Col.No).ColumnName
+            DriverCol.DisplayMember = DriverTable.Columns(0).ColumnName
 
             ' Inserting the new column at 8 pushes the bound DriverName column to 9, so removing 9
             ' restores the indexes that Col relies on. The certificate column at 19 uses the same
